@@ -1,0 +1,231 @@
+''' <summary>
+''' A table drawn on the canvas as a box. Position and size are in grid units, which are multiplied
+''' by unitSize to get pixels.
+''' </summary>
+Public Class Table : Inherits CanvasObject
+    Public Const PROP_OFFSET As Int16 = 3
+    Public columns As ArrayList
+    Public lName As String
+    Public lx As Integer
+    Public ly As Integer
+    Public width As Integer
+    Public height As Integer
+
+    Public Sub New()
+        Name = "Untitled"
+        x = 4
+        y = 4
+        width = 3
+        height = 3
+        columns = New ArrayList
+    End Sub
+
+    Public Sub New(ByVal tName As String, ByVal tx As Integer, ByVal ty As Integer, Optional ByVal twidth As Integer = 8, Optional ByVal theight As Integer = 1)
+        Name = tName
+        x = tx
+        y = ty
+        width = twidth
+        height = theight
+        columns = New ArrayList
+    End Sub
+
+    Public Sub AddColumn(ByVal c As Column)
+        c.owner = Me
+        columns.Add(c)
+        ' Columns are kept in their own IComparable order. Paint numbers the rows and checkClick
+        ' picks rows in this same order.
+        columns.Sort()
+    End Sub
+
+    Public Sub removeColumn(ByVal c As Column)
+        columns.Remove(c)
+    End Sub
+
+    Public Sub UpdateSize()
+        columns.Sort()
+        ' One row for the title plus one row per column. For example, 4 columns give a height of
+        ' 5.
+        height = columns.Count + 1
+    End Sub
+
+    Public Sub Paint(ByVal g As Graphics, ByVal unitSize As Rectangle, ByVal backing As Boolean, ByVal clip As Rectangle)
+        Dim myColumn As Column
+        Dim numOffset As Int16
+        Dim rowOffset As Integer = 1
+        ' Nothing can be measured at zero size, and the width calculation below divides by
+        ' unitSize.Width.
+        If unitSize.Width < 1 Or unitSize.Height < 1 Then Return
+        ' Text is 70% of a row's height, with a floor of 4 px. For example, a 20 px row gives 14
+        ' px column text, a 17.5 px title and 7 px markers.
+        Dim myFont As Single = unitSize.Height * 0.7
+        If myFont < 4 Then
+            myFont = 4
+        Else
+        End If
+        Dim secFont As Font
+        Dim PKFont As Font
+        Dim titleFont As Font = New Font("Arial", myFont * 1.25, FontStyle.Regular, GraphicsUnit.Pixel)
+        secFont = New Font("Arial", myFont, GraphicsUnit.Pixel)
+        PKFont = New Font(secFont, FontStyle.Underline)
+        Dim minorFont As Font = New Font("Arial", myFont / 2, GraphicsUnit.Pixel)
+
+        Dim title As String
+        Dim colName As String
+        Dim w As Single
+        Dim stringSize As Single
+        Dim RightSide As Single
+
+
+        'finding the width of the table
+        stringSize = g.MeasureString(Name, titleFont).Width / unitSize.Width + 0.5
+        For Each i As Column In columns 'box will ahve a minimum width of some
+            colName = i.Name
+            If i.type.Length > 0 Then
+                colName = colName & ": " & i.type
+            Else
+            End If
+            ' Width in units is the text width plus 3 units for the PK/FK cell plus a 0.4 margin.
+            ' For example, 150 px of text on 20 px units gives 7.5 + 3.4 = 10.9, which rounds up
+            ' to a width of 11.
+            w = g.MeasureString(colName, secFont).Width / unitSize.Width + 3 + 0.4
+            If w > stringSize Then
+                stringSize = w
+            Else
+            End If
+        Next
+
+        ' Width is recalculated on every paint, so checkClick tests against the width from the
+        ' last paint.
+        width = Math.Ceiling(stringSize)
+
+        'drawing onto the canvas
+        g.FillRectangle(Brushes.White, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'background of table
+        g.FillRectangle(Brushes.AliceBlue, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, unitSize.Height) 'title background
+        g.DrawRectangle(New Pen(Color.Black), clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'border of table
+        g.DrawLine(New Pen(Color.Black), clip.X + x * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + width) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height) 'lower edge of title
+        ' The divider sits 3 units from the left, matching the +3 used in the width calculation
+        ' and the x offset of the column name text.
+        g.DrawLine(New Pen(Color.Black), clip.X + (x + 3) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
+        Dim lx_int As Integer
+        lx_int = clip.X + x * unitSize.Width + (width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2 'adjusting the x so the title appears in a centered position
+        g.DrawString(Name, titleFont, Brushes.Black, lx_int, clip.Y + (y + 0.1) * unitSize.Height) 'title text
+
+        Dim notNull As String
+        For Each myColumn In columns
+            numOffset = numOffset + 1
+            ' Position is the 1-based row in the sorted list. It is rewritten on every paint.
+            myColumn.position = numOffset
+            notNull = ""
+            If myColumn.PK = True Then
+                notNull = "PK"
+            End If
+            If myColumn.FK = True Then
+                notNull = "FK"
+            End If
+            ' A column that is both a key and a reference shows both labels.
+            If myColumn.PK And myColumn.FK Then
+                notNull = "PK, FK"
+            End If
+
+            colName = myColumn.Name
+            If myColumn.type.Length > 0 Then
+                colName = colName & ": " & myColumn.type
+            End If
+            title = colName
+
+            Dim curFont As Font
+            curFont = secFont
+            If myColumn.PK Then
+                curFont = PKFont
+            Else
+            End If
+            g.DrawString(title, curFont, Brushes.Black, clip.X + (x + 3 + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'name
+            g.DrawString(notNull, curFont, Brushes.Black, clip.X + (x + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'PK literal
+            ' The N and U markers share one right-aligned slot. U is drawn half a row lower than
+            ' N.
+            RightSide = clip.X + (x + width - 0.1) * unitSize.Width - g.MeasureString("N", minorFont).Width
+            ' A primary key column always shows as not null and unique, whatever its own flags
+            ' are.
+            If myColumn.NotNull = True Or myColumn.PK = True Then
+                g.DrawString("N", minorFont, Brushes.Black, RightSide, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'Not null informative markers
+            Else
+            End If
+            If myColumn.UniqueValues = True Or myColumn.PK = True Then
+                g.DrawString("U", minorFont, Brushes.Black, RightSide, clip.Y + (y + rowOffset + 0.5) * unitSize.Height) 'Unique informative markers
+            Else
+            End If
+            rowOffset = rowOffset + 1
+        Next
+    End Sub
+
+    Public Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer
+        ' Unlike Paint, no clip offset is added here, so callers pass positions relative to the
+        ' canvas.
+        If globalX < x * unitSize.Width Or globalX > (x + width) * unitSize.Width Then
+            Return -1
+        Else
+        End If
+        If globalY < y * unitSize.Height Or globalY > (y + height) * unitSize.Height Then
+            Return -1
+        Else
+        End If
+        globalY = globalY - (y * unitSize.Height)
+        Dim result As Int16
+        ' Assigning to Int16 rounds the quotient to the nearest whole number, with ties going to
+        ' even. For example, 50 px below the top with 20 px rows gives 2.5, which becomes 2.
+        result = globalY / unitSize.Height 'giving index of the clicked row
+        ' With no columns this gives -1, and the check below turns that into 0.
+        If result >= columns.Count Then
+            result = columns.Count - 1
+        Else
+        End If
+        If result < 0 Then
+            result = 0 'just in case
+        Else
+        End If
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Positions are stored as whole units. Int rounds down, so 2.7 becomes 2 and -0.5 becomes -1.
+    ''' </summary>
+    Public Overloads Property x() As Single
+        Get
+            Return lx
+        End Get
+        Set(ByVal Value As Single)
+            lx = Int(Value)
+        End Set
+    End Property
+
+    Public Overloads Property y() As Single
+        Get
+            Return ly
+        End Get
+        Set(ByVal Value As Single)
+            ly = Int(Value)
+        End Set
+    End Property
+
+    Public ReadOnly Property MessageName() As String
+        Get
+            Return Name
+        End Get
+    End Property
+
+    Public Overloads Property Name() As String
+        Get
+            Return lName
+        End Get
+        Set(ByVal Value As String)
+            ' Spaces become underscores because SQLGen writes the name unquoted into CREATE TABLE
+            ' and constraint names.
+            lName = SafeName(Value)
+        End Set
+    End Property
+
+    Public Shared Function SafeName(ByVal source As String)
+        source = source.Replace(" ", "_")
+        Return source
+    End Function
+End Class
