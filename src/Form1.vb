@@ -232,7 +232,7 @@ Public Class Form1
             centre = False
         End If
 
-        points(0).X = start.X + (start.Height \ (start.References.Count + 1)) * (start.References.IndexOf(dest) + 1)
+        points(0).X = start.X + (start.Width \ (start.References.Count + 1)) * (start.References.IndexOf(dest) + 1)
         points(3).X = dest.X + 0.5 * dest.Width
         If dest.Rectangular Then
             points(3).X += (dest.Width \ (dest.Referers.Count + 1)) * (dest.Referers.IndexOf(start) + 1) - 0.5 * dest.Width
@@ -797,8 +797,9 @@ Public Class Form1
         obj.ReferenceNames.Clear()
     End Sub
     ''' <summary>
-    ''' A name with one dot is Table.Column, and a name without a dot matches a non-table object by
-    ''' GetReferenceName. The first match is returned; any other form gives Nothing.
+    ''' A name with one dot is Table.Column, and a name without a dot matches a Referable object (an
+    ''' entity or a multiple join) by GetReferenceName. The first match is returned; any other form
+    ''' gives Nothing.
     ''' </summary>
     Public Function FindReference(ByVal rName As String) As Referable
         Dim sp() As String = rName.Split(".")
@@ -823,7 +824,7 @@ Public Class Form1
                 Next
             Case 1
                 For Each obj In objects
-                    If Not TypeOf (obj) Is Table Then
+                    If TypeOf (obj) Is Referable Then
                         r = DirectCast(obj, Referable)
                         If r.GetReferenceName() = sp(0) Then
                             Return r
@@ -851,13 +852,13 @@ Public Class Form1
         Dim fList() As String
         Dim curF As String
         curF = Application.ExecutablePath
-        curF = curF.Substring(0, curF.LastIndexOf("\"))
+        curF = curF.Substring(0, curF.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
         fList = System.IO.Directory.GetFiles(curF)
         For Each curF In fList
             If curF.EndsWith(TYPE_SET_EXTENSION) Then
                 tempTypeSet = New MenuItem
-                curF = curF.Substring(curF.LastIndexOf("\") + 1)
+                curF = curF.Substring(curF.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 tempTypeSet.Text = curF.Substring(0, curF.LastIndexOf(TYPE_SET_EXTENSION))
                 DataTypeSetMenu.MenuItems.Add(tempTypeSet)
                 AddHandler tempTypeSet.Click, AddressOf ChangeTypeSetHandler
@@ -900,7 +901,7 @@ Public Class Form1
         Dim inFile As String
         Try
             curPath = Application.ExecutablePath
-            curPath = curPath.Substring(0, curPath.LastIndexOf("\") + 1)
+            curPath = curPath.Substring(0, curPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
             Select Case name
                 Case DEFAULT_TYPE_SET_LABEL
                     dataTypes = Split(DEFAULT_DATA_TYPES, vbCrLf)
@@ -955,6 +956,7 @@ Public Class Form1
         PrintDialog.PrinterSettings = printSettings
         PrintDialog.ShowDialog()
         PrintDocument.PrinterSettings = PrintDialog.PrinterSettings
+        PrintDocument.DefaultPageSettings = pageSettings
         PrintDocument.Print()
     End Sub
 

@@ -2,7 +2,7 @@
 ''' A table drawn on the canvas as a box. Position and size are in grid units, which are multiplied
 ''' by unitSize to get pixels.
 ''' </summary>
-Public Class Table : Inherits CanvasObject
+Public Class Table : Implements CanvasObject
     Public Const PROP_OFFSET As Int16 = 3
     Public columns As ArrayList
     Public lName As String
@@ -48,7 +48,7 @@ Public Class Table : Inherits CanvasObject
         height = columns.Count + 1
     End Sub
 
-    Public Sub Paint(ByVal g As Graphics, ByVal unitSize As Rectangle, ByVal backing As Boolean, ByVal clip As Rectangle)
+    Public Sub Paint(ByVal g As Graphics, ByVal unitSize As Rectangle, ByVal backing As Boolean, ByVal clip As Rectangle) Implements CanvasObject.Paint
         Dim myColumn As Column
         Dim numOffset As Int16
         Dim rowOffset As Integer = 1
@@ -158,7 +158,7 @@ Public Class Table : Inherits CanvasObject
         Next
     End Sub
 
-    Public Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer
+    Public Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer Implements CanvasObject.checkClick
         ' Unlike Paint, no clip offset is added here, so callers pass positions relative to the
         ' canvas.
         If globalX < x * unitSize.Width Or globalX > (x + width) * unitSize.Width Then
@@ -189,7 +189,7 @@ Public Class Table : Inherits CanvasObject
     ''' <summary>
     ''' Positions are stored as whole units. Int rounds down, so 2.7 becomes 2 and -0.5 becomes -1.
     ''' </summary>
-    Public Overloads Property x() As Single
+    Public Overloads Property x() As Single Implements CanvasObject.x
         Get
             Return lx
         End Get
@@ -198,7 +198,7 @@ Public Class Table : Inherits CanvasObject
         End Set
     End Property
 
-    Public Overloads Property y() As Single
+    Public Overloads Property y() As Single Implements CanvasObject.y
         Get
             Return ly
         End Get
@@ -207,13 +207,13 @@ Public Class Table : Inherits CanvasObject
         End Set
     End Property
 
-    Public ReadOnly Property MessageName() As String
+    Public ReadOnly Property MessageName() As String Implements CanvasObject.MessageName
         Get
             Return Name
         End Get
     End Property
 
-    Public Overloads Property Name() As String
+    Public Overloads Property Name() As String Implements CanvasObject.Name
         Get
             Return lName
         End Get

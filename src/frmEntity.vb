@@ -106,6 +106,12 @@ Public Class frmEntity
         Me.txtFieldName.SelectAll()
     End Sub
 
+    Private Sub chkPK_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPK.CheckedChanged
+        If Me.lstFields.SelectedIndex > -1 Then
+            curEntity.Fields(lstFields.SelectedIndex).PK = Me.chkPK.Checked
+        End If
+    End Sub
+
     Private Sub cmdRemoveField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveField.Click
         If Me.lstFields.SelectedIndex = -1 Then Exit Sub
 

@@ -70,7 +70,7 @@ Public Class frmReference
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         AddReference()
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Public Sub AddReference()
@@ -90,7 +90,7 @@ Public Class frmReference
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class
 

@@ -1,0 +1,95 @@
+Imports System.Drawing.Printing
+
+''' <summary>
+''' Painting, the canvas size, join routes and printing.
+''' </summary>
+Public Class CanvasTests
+    Private Shared Function Dark(ByVal page As Bitmap, ByVal area As Rectangle) As Integer
+        Dim count As Integer
+        For x As Integer = area.Left To area.Right - 1
+            For y As Integer = area.Top To area.Bottom - 1
+                If page.GetPixel(x, y).GetBrightness() < 0.3 Then count += 1
+            Next
+        Next
+        Return count
+    End Function
+
+    <Fact>
+    Public Sub PaintFitsTablesAndDrawsEntities()
+        Dim f As Form1 = OpenDrawing(LabelXml, TablesXml, ErdXml)
+        Using page As New Bitmap(600, 450), g As Graphics = Graphics.FromImage(page)
+            f.PaintSchema(g, New Rectangle(0, 0, 600, 450))
+            Dim customer As Table = f.objects(1)
+            Assert.InRange(customer.width, 5, 12)
+            Assert.Equal({1, 2}, customer.columns.Cast(Of Column)().Select(Function(c) c.position))
+            Dim product As Entity = f.objects(3)
+            Assert.Equal(3, product.Height)
+            ' 25 pixels a unit: the entity's box starts at (50, 225).
+            Assert.True(Dark(page, New Rectangle(50, 225, product.Width * 25, 75)) > 100)
+            Assert.Equal(0, Dark(page, New Rectangle(0, 340, 600, 110)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColumnsSortPrimaryKeysFirstThenByName()
+        Dim t As New Table
+        t.AddColumn(New Column(t, "b", "", False, False, False, False))
+        t.AddColumn(New Column(t, "z", "", True, False, False, False))
+        t.AddColumn(New Column(t, "a", "", False, False, False, False))
+        Assert.Equal({"z", "a", "b"}, t.columns.Cast(Of Column)().Select(Function(c) c.Name))
+    End Sub
+
+    <Fact>
+    Public Sub VerticalJoinLeavesTheSlotItsWidthGives()
+        Dim f As New Form1
+        Dim upper As New Entity("A", 2, 2, 8, 2)
+        Dim lower As New Entity("B", 2, 8, 8, 2)
+        upper.References.Add(lower)
+        lower.Referers.Add(upper)
+        Using page As New Bitmap(200, 200), g As Graphics = Graphics.FromImage(page)
+            g.Clear(Color.White)
+            f.DrawJoin(upper, lower, g, New Rectangle(0, 0, 10, 10), False, New Rectangle(0, 0, 200, 200))
+            ' One join over a width of 8 leaves at x = 2 + 8 \ 2, straight down to the slot below.
+            Assert.Equal(10, Dark(page, New Rectangle(60, 45, 1, 10)))
+            Assert.Equal(0, Dark(page, New Rectangle(20, 40, 39, 20)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CanvasSizeDialogSetsHeightAndRatio()
+        Dim f As New Form1
+        Answer(Of frmCanvasSize)(Sub(d)
+                                     d.numWidth.Value = 30
+                                     d.numHeight.Value = 20
+                                     d.cmdOK.PerformClick()
+                                 End Sub)
+        f.MenuItem3.PerformClick()
+        AssertAnswered()
+        Assert.Equal(20, f.modelHeight)
+        Assert.Equal(1.5, f.modelRatio, 4)
+        Answer(Of frmCanvasSize)(Sub(d) d.numWidth.Value = 5)
+        f.MenuItem3.PerformClick()
+        Assert.Equal(1.5, f.modelRatio, 4)
+    End Sub
+
+    <Fact>
+    Public Sub PrintDrawsTheDrawingOnThePageSetUpForIt()
+        Dim f As Form1 = OpenDrawing(TablesXml)
+        f.PrintDocument.PrintController = New PreviewPrintController
+        Answer(Of Form)(Sub(d)
+                            Find(Of RadioButton)(d, "Landscape").Checked = True
+                            Find(Of Button)(d, "OK").PerformClick()
+                        End Sub)
+        f.MenuItem6.PerformClick()
+        AssertAnswered()
+        Dim landscape As Boolean
+        AddHandler f.PrintDocument.PrintPage, Sub(sender, e) landscape = e.PageSettings.Landscape
+        Answer(Of Form)()
+        f.cdmPrint.PerformClick()
+        Dim page As Bitmap = DirectCast(f.PrintDocument.PrintController, PreviewPrintController).GetPreviewPageInfo()(0).Image
+        Assert.True(landscape)
+        ' The tables stand in the top third of the canvas; nothing is drawn below them.
+        Assert.True(Dark(page, New Rectangle(0, 0, page.Width, page.Height \ 3)) > 1000)
+        Assert.Equal(0, Dark(page, New Rectangle(0, page.Height \ 2, page.Width, page.Height \ 2)))
+    End Sub
+End Class

@@ -1,0 +1,68 @@
+''' <summary>
+''' Start, New, Open and Save, as Form1 runs them.
+''' </summary>
+Public Class FileTests
+    <Fact>
+    Public Sub StartListsTypeSetsBesideTheProgramAndLoadsTheChosenOne()
+        Dim dts As String = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "Tiny.dts")
+        File.WriteAllText(dts, "Money" & vbCrLf & "Text")
+        Try
+            Using f As New Form1
+                f.Show()
+                Dim item As MenuItem = f.DataTypeSetMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Tiny")
+                item.PerformClick()
+                Assert.Equal({"Money", "Text"}, f.TypeSet)
+                Assert.True(item.Checked)
+                Assert.False(f.DataTypeSetMenu.MenuItems(0).Checked)
+            End Using
+        Finally
+            File.Delete(dts)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OpenBuildsEveryKindOfObjectWithItsJoins()
+        ' The label comes before the entity, whose join to the multiple join must still be found.
+        Dim f As Form1 = OpenDrawing(LabelXml, TablesXml, ErdXml)
+        Assert.Equal(18, f.modelHeight)
+        Assert.Equal(24 / 18, f.modelRatio, 4)
+        Assert.Equal("Orders schema", DirectCast(f.objects(0), Label).caption)
+        Dim orders As Table = f.objects(2)
+        Dim fk As Column = orders.columns(1)
+        Assert.Equal("CustomerId", fk.Name)
+        Assert.True(fk.FK)
+        Dim id As Column = fk.References(0)
+        Assert.Equal("Customer.Id", id.GetReferenceName())
+        Assert.True(id.NotNull And id.UniqueValues)
+        Assert.True(id.Referers.Contains(fk))
+        Dim product As Entity = f.objects(3)
+        Assert.Equal({"Sku", "Code"}, product.Fields.Cast(Of EntityField)().Select(Function(x) x.Name))
+        Assert.True(product.Fields(0).PK)
+        Assert.Same(f.objects(4), product.References(0))
+        Assert.True(DirectCast(f.objects(4), MultiJoin).Referers.Contains(product))
+    End Sub
+
+    <Fact>
+    Public Sub SaveThenOpenKeepsTheDrawing()
+        Dim first As String = IO.Path.GetTempFileName()
+        Dim second As String = IO.Path.GetTempFileName()
+        OpenDrawing(LabelXml, TablesXml, ErdXml).Save(first)
+        Dim text As String = File.ReadAllText(first)
+        Assert.Contains("<Reference target=""Customer.Id"" />", text)
+        Assert.Contains("<Reference target=""Sells"" />", text)
+        Assert.Contains("<Field name=""Sku"" pk=""True"" />", text)
+        Dim f As New Form1
+        f.Open(first)
+        f.Save(second)
+        Assert.Equal(text, File.ReadAllText(second))
+    End Sub
+
+    <Fact>
+    Public Sub NewEmptiesTheDrawingAndResetsTheCanvas()
+        Dim f As Form1 = OpenDrawing(TablesXml)
+        f.fmNew.PerformClick()
+        Assert.Empty(f.objects)
+        Assert.Equal(15, f.modelHeight)
+        Assert.Equal(4 / 3, f.modelRatio, 4)
+    End Sub
+End Class
