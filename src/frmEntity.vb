@@ -129,10 +129,10 @@ Public Class frmEntity
     End Sub
 
     Private Sub cmdConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConvert.Click
-        ' Hide and Dispose do not raise Closing, so a name typed in txtName is not copied to the
-        ' entity on this path.
+        ' Closing only runs once the entity has been converted, so a name typed in txtName does not
+        ' reach the new table on this path.
         Me.Hide()
         ownerF.ConvertEntity2Table(curEntity)
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class
