@@ -124,8 +124,22 @@ Public Class frmEntity
         If Me.txtFieldName.Text.Length > 0 Then
             ' An empty name leaves the field's old name.
             curEntity.Fields(lstFields.SelectedIndex).Name = Me.txtFieldName.Text
+            lstFields.Items(lstFields.SelectedIndex) = Me.txtFieldName.Text
         End If
+        ' The sort waits until the click that took the focus has been handled, so that click still
+        ' finds the field on the row it was made on.
+        BeginInvoke(New MethodInvoker(AddressOf SortFields))
+    End Sub
+
+    Private Sub SortFields()
+        ' The rows follow the new order, and the field selected by then stays selected.
+        Dim selected As EntityField = Nothing
+        If Me.lstFields.SelectedIndex > -1 Then selected = curEntity.Fields(lstFields.SelectedIndex)
         curEntity.Fields.Sort()
+        For i As Integer = 0 To curEntity.Fields.Count - 1
+            lstFields.Items(i) = curEntity.Fields(i).Name
+        Next
+        lstFields.SelectedIndex = curEntity.Fields.IndexOf(selected)
     End Sub
 
     Private Sub cmdConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConvert.Click

@@ -64,14 +64,14 @@ Public Class frmSQL
         'user hit generate script
         Dim qWindow As New frmQueryWindow()
 
-        ' Display blocks until the query window closes, after which this form is disposed.
+        ' Display blocks until the query window closes, after which this form is closed.
         Me.Hide()
         ' Combo order is the reverse of CASCADE_ACTION, so index 0 (Cascade) becomes 2 and index 2
         ' (Omit) becomes 0; the delete combo only yields 2 or 1.
         qWindow.Display(SQLGen.GenerateCreateScript(ownerForm.objects, CType(2 - cmbUpdate.SelectedIndex, SQLGen.CASCADE_ACTION), _
             CType(2 - cmbDelete.SelectedIndex, SQLGen.CASCADE_ACTION), _
                 CType(cmbDialect.SelectedIndex, SQLGen.SQL_DIALECT)), ownerForm)
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cmbDialect_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDialect.SelectedIndexChanged

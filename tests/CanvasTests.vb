@@ -93,3 +93,82 @@ Public Class CanvasTests
         Assert.Equal(0, Dark(page, New Rectangle(0, page.Height \ 2, page.Width, page.Height \ 2)))
     End Sub
 End Class
+
+''' <summary>
+''' The Canvas and ERD menus and the mouse on the canvas; one unit is 25 pixels.
+''' </summary>
+Public Class MouseTests
+    Private Shared Function Canvas(ByVal ParamArray parts() As String) As Form1
+        Dim f As Form1 = OpenDrawing(parts)
+        f.ClientSize = New Size(600, 450)
+        f.Repaint()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub BlueAidsAndArrowsAreDrawnOnlyWhileTicked()
+        Dim f As Form1 = OpenDrawing(TablesXml)
+        Dim ticked(1) As Boolean
+        Dim blue(1), dark(1) As Integer
+        For pass As Integer = 0 To 1
+            ticked(pass) = f.cmBounds.Checked And f.cmArrows.Checked
+            Using page As New Bitmap(700, 450), g As Graphics = Graphics.FromImage(page)
+                f.PaintSchema(g, New Rectangle(0, 0, 700, 450))
+                ' The canvas is 24 units wide, so its bounds stand at x = 600.
+                If page.GetPixel(600, 200).ToArgb() = Color.LightBlue.ToArgb() Then blue(pass) = 1
+                For x As Integer = 0 To 699
+                    For y As Integer = 0 To 449
+                        If page.GetPixel(x, y).GetBrightness() < 0.3 Then dark(pass) += 1
+                    Next
+                Next
+            End Using
+            f.cmBounds.PerformClick()
+            f.cmArrows.PerformClick()
+        Next
+        Assert.Equal({True, False}, ticked)
+        Assert.Equal({1, 0}, blue)
+        Assert.True(dark(0) > dark(1) + 10)
+    End Sub
+
+    <Fact>
+    Public Sub AddLabelAndAddMultipleJoinTakeTheTypedNames()
+        Dim f As New Form1
+        Answer(Of Form)(Typed("Billing"))
+        f.MenuItem8.PerformClick()
+        Answer(Of Form)(Typed("Buys"))
+        f.emMultiJoin.PerformClick()
+        AssertAnswered()
+        Assert.Equal("Billing", DirectCast(f.objects(0), Label).caption)
+        Assert.Equal("Buys", DirectCast(f.objects(1), MultiJoin).Name)
+    End Sub
+
+    <Fact>
+    Public Sub RemoveItemDeletesTheObjectPressedOnlyWhenConfirmed()
+        Dim f As Form1 = Canvas(LabelXml)
+        Dim l As Label = f.objects(0)
+        Answer(Of Form)(Pressed("No"))
+        f.MenuItem5.PerformClick()
+        Mouse(f, "OnMouseDown", 50, 10)
+        Assert.Same(l, f.objects(0))
+        Answer(Of Form)(Pressed("Yes"))
+        f.MenuItem5.PerformClick()
+        Mouse(f, "OnMouseDown", 50, 10)
+        AssertAnswered()
+        Assert.Empty(f.objects)
+    End Sub
+
+    <Fact>
+    Public Sub DraggingMovesAnObjectAndAClickOpensItsEditor()
+        Dim f As Form1 = Canvas(LabelXml)
+        Dim l As Label = f.objects(0)
+        Drag(f, 50, 10, 100, 100)
+        Assert.Equal(5, l.x)
+        Assert.Equal(4, l.y)
+        Assert.Equal("Orders schema", l.caption)
+        Answer(Of Form)(Typed("Totals"))
+        Drag(f, 150, 110)
+        AssertAnswered()
+        Assert.Equal("Totals", l.caption)
+        Assert.Equal(5, l.x)
+    End Sub
+End Class

@@ -54,6 +54,30 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub EntityFieldsKeepTheirRowsAfterARename()
+        Dim f As New Form1
+        Dim person As New Entity("Person", 2, 2, 3, 2)
+        Answer(Of frmEntity)(Sub(d)
+                                 For Each name As String In {"Name", "Id"}
+                                     d.cmdAddField.PerformClick()
+                                     d.txtFieldName.Text = name
+                                     ' As a click on Primary Key or Remove Selected takes the focus.
+                                     d.chkPK.Focus()
+                                     Application.DoEvents()
+                                 Next
+                                 d.chkPK.Checked = True
+                                 d.lstFields.SelectedIndex = d.lstFields.Items.IndexOf("Name")
+                                 d.cmdRemoveField.Focus()
+                                 d.cmdRemoveField.PerformClick()
+                             End Sub)
+        f.EditEntity(person)
+        AssertAnswered()
+        Dim id As EntityField = person.Fields.Cast(Of EntityField)().Single()
+        Assert.Equal("Id", id.Name)
+        Assert.True(id.PK)
+    End Sub
+
+    <Fact>
     Public Sub ScriptIsBlockedByAColumnJoinedToAMultipleJoin()
         Dim f As Form1 = OpenDrawing(LabelXml, TablesXml, ErdXml, _
             "<Table name=""Sales"" x=""1"" y=""14"" width=""8"" height=""2""><Column name=""Amount"" dataType=""Money"" pk=""False"" fk=""True"">" & _

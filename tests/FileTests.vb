@@ -1,5 +1,5 @@
 ''' <summary>
-''' Start, New, Open and Save, as Form1 runs them.
+''' Start, New, Open, Save and Close, as Form1 runs them.
 ''' </summary>
 Public Class FileTests
     <Fact>
@@ -64,5 +64,46 @@ Public Class FileTests
         Assert.Empty(f.objects)
         Assert.Equal(15, f.modelHeight)
         Assert.Equal(4 / 3, f.modelRatio, 4)
+    End Sub
+
+    ''' <summary>
+    ''' Shows a Form1 and opens path through File > Open.
+    ''' </summary>
+    Private Shared Function Opened(ByVal path As String) As Form1
+        Dim f As New Form1 With {.ClientSize = New Size(600, 450)}
+        f.Show()
+        f.OFD.FileName = path
+        Answer(Of Form)(Pressed("Open"))
+        f.fmOpen.PerformClick()
+        f.Repaint()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub ClosingAfterAScriptAsksToSave()
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllText(path, "<Schema width=""24"" height=""18"">" & TablesXml & "</Schema>")
+        Dim f As Form1 = Opened(path)
+        Answer(Of frmQueryWindow)()
+        Answer(Of frmSQL)(Sub(d) d.cmdGenerate.PerformClick())
+        f.psGenerateSQL.PerformClick()
+        ' Customer's title row, from (1, 2) to (5, 6).
+        Drag(f, 50, 60, 100, 100)
+        Answer(Of Form)(Pressed("Cancel"))
+        f.Close()
+        Assert.False(f.IsDisposed)
+        Answer(Of Form)(Pressed("Yes"))
+        f.Close()
+        AssertAnswered()
+        Assert.True(f.IsDisposed)
+        Dim saved As String = File.ReadAllText(path)
+        Assert.Contains("<Table name=""Customer"" x=""5"" y=""6""", saved)
+        f = Opened(path)
+        Drag(f, 150, 160, -100, -100)
+        Answer(Of Form)(Pressed("No"))
+        f.Close()
+        AssertAnswered()
+        Assert.True(f.IsDisposed)
+        Assert.Equal(saved, File.ReadAllText(path))
     End Sub
 End Class
