@@ -124,7 +124,6 @@ Public Class frmEntity
         If Me.txtFieldName.Text.Length > 0 Then
             ' An empty name leaves the field's old name.
             curEntity.Fields(lstFields.SelectedIndex).Name = Me.txtFieldName.Text
-            lstFields.Items(lstFields.SelectedIndex) = Me.txtFieldName.Text
         End If
         ' The sort waits until the click that took the focus has been handled, so that click still
         ' finds the field on the row it was made on.

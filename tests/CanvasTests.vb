@@ -4,7 +4,7 @@ Imports System.Drawing.Printing
 ''' Painting, the canvas size, join routes and printing.
 ''' </summary>
 Public Class CanvasTests
-    Private Shared Function Dark(ByVal page As Bitmap, ByVal area As Rectangle) As Integer
+    Friend Shared Function Dark(ByVal page As Bitmap, ByVal area As Rectangle) As Integer
         Dim count As Integer
         For x As Integer = area.Left To area.Right - 1
             For y As Integer = area.Top To area.Bottom - 1
@@ -116,11 +116,7 @@ Public Class MouseTests
                 f.PaintSchema(g, New Rectangle(0, 0, 700, 450))
                 ' The canvas is 24 units wide, so its bounds stand at x = 600.
                 If page.GetPixel(600, 200).ToArgb() = Color.LightBlue.ToArgb() Then blue(pass) = 1
-                For x As Integer = 0 To 699
-                    For y As Integer = 0 To 449
-                        If page.GetPixel(x, y).GetBrightness() < 0.3 Then dark(pass) += 1
-                    Next
-                Next
+                dark(pass) = CanvasTests.Dark(page, New Rectangle(0, 0, 700, 450))
             End Using
             f.cmBounds.PerformClick()
             f.cmArrows.PerformClick()
