@@ -53,6 +53,9 @@ Public Class Entity
             g.DrawString(f.Name, curFont, Brushes.Black, left + 0.1 * unitSize.Width, top + (row + 0.1) * unitSize.Height)
             row += 1
         Next
+        titleFont.Dispose()
+        PKFont.Dispose()
+        font.Dispose()
     End Sub
 
     Public Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer Implements CanvasObject.checkClick

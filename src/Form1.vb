@@ -69,10 +69,12 @@ Public Class Form1
 
 
     Public Sub Repaint()
-        PaintSchema(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height))
+        Dim g As Graphics = Me.CreateGraphics()
+        PaintSchema(g, New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height))
+        g.Dispose()
     End Sub
     Public Sub Repaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        PaintSchema(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height))
+        Repaint()
     End Sub
     ''' <summary>
     ''' Works in model units: the canvas is modelHeight units tall and modelHeight * modelRatio
@@ -420,13 +422,13 @@ Public Class Form1
             SortReferers()
             modified = True
         End If
-        Repaint(Nothing, New PaintEventArgs(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)))
+        Repaint()
     End Sub
 
     Public Sub EditTable(ByVal t As Table)
         Dim d As New frmTable
         d.Display(t, Me, dataTypes)
-        Repaint(Nothing, New PaintEventArgs(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)))
+        Repaint()
     End Sub
     Public Sub EditLabel(ByVal l As Label)
         Dim newCaption As String
@@ -453,7 +455,7 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        Repaint(Nothing, New PaintEventArgs(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)))
+        Repaint()
     End Sub
 
 #End Region
@@ -461,7 +463,7 @@ Public Class Form1
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Dim d As New frmCanvasSize
         d.Display(Me)
-        Repaint(Nothing, New PaintEventArgs(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)))
+        Repaint()
     End Sub
 
     Private Sub cmBounds_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmBounds.Click
@@ -503,6 +505,14 @@ Public Class Form1
         If deleting AndAlso dragObj IsNot Nothing AndAlso _
             MsgBox("Are you sure you want to delete " & dragObj.MessageName & "?", MsgBoxStyle.YesNo, "Delete?") = MsgBoxResult.Yes Then
             objects.Remove(dragObj)
+            ' Joins to and from the deleted object, or from its columns, go with it.
+            If TypeOf dragObj Is Table Then
+                For Each c As Column In DirectCast(dragObj, Table).columns
+                    Unlink(c)
+                Next
+            ElseIf TypeOf dragObj Is Referable Then
+                Unlink(dragObj)
+            End If
             dragObj = Nothing
             dragging = False
         End If
@@ -515,7 +525,19 @@ Public Class Form1
         t = New Table("Untitled", 1, 1, 8, 1)
         objects.Add(t)
         EditTable(t)
-        Repaint(Nothing, New PaintEventArgs(Me.CreateGraphics(), New Rectangle(0, 0, Me.ClientSize.Width, Me.ClientSize.Height)))
+        Repaint()
+    End Sub
+
+    ''' <summary>
+    ''' Takes r out of the joins of every object that it joins or that joins it.
+    ''' </summary>
+    Public Sub Unlink(ByVal r As Referable)
+        For Each other As Referable In r.Referers
+            other.References.Remove(r)
+        Next
+        For Each other As Referable In r.References
+            other.Referers.Remove(r)
+        Next
     End Sub
 
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
@@ -599,9 +621,12 @@ Public Class Form1
                 root.AppendChild(el)
             End If
         Next
+        ' A failed save says so and leaves the drawing marked as modified.
         Try
             doc.Save(fPath)
-        Catch
+        Catch ex As Exception
+            MsgBox("The save failed, due to the following error:" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Save Failed")
+            Exit Sub
         End Try
         modified = False
     End Sub
@@ -645,6 +670,7 @@ Public Class Form1
         End Try
         Try
             activeTypeSet = doc.ChildNodes(0).Attributes.GetNamedItem("typeSet").Value
+            UpdateTypeSet()
         Catch e As Exception
         End Try
 
@@ -786,8 +812,10 @@ Public Class Form1
             If n <> "" Then
                 Try
                     rO = FindReference(n)
-                    obj.References.Add(rO)
+                    ' The back-link comes first, so a name that matches nothing throws before a
+                    ' reference to Nothing is kept.
                     rO.Referers.Add(obj)
+                    obj.References.Add(rO)
                     n = ""
                 Catch
                 End Try
@@ -908,6 +936,7 @@ Public Class Form1
                 Case Else
                     sr = New System.IO.StreamReader(curPath & name & TYPE_SET_EXTENSION)
                     inFile = sr.ReadToEnd()
+                    sr.Close()
                     ' Entries are separated by CR LF; a trailing line break adds an empty last
                     ' entry.
                     dataTypes = Split(inFile, vbCrLf)
@@ -933,8 +962,17 @@ Public Class Form1
     End Sub
 
     Private Sub fmOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmOpen.Click
-        OFD.ShowDialog()
-        If OFD.FileName <> "" Then
+        If OFD.ShowDialog() = DialogResult.OK AndAlso OFD.FileName <> "" Then
+            ' Unsaved changes are offered for saving first, as for a new document.
+            If modified Then
+                Select Case ShowSavePrompt()
+                    Case MsgBoxResult.Yes
+                        fmSave_Click(sender, New EventArgs())
+                        If modified Then Exit Sub
+                    Case MsgBoxResult.Cancel
+                        Exit Sub
+                End Select
+            End If
             curFilePath = OFD.FileName
             Open(OFD.FileName)
         End If
@@ -954,7 +992,7 @@ Public Class Form1
     Private Sub cdmPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cdmPrint.Click
         ' Sharing printSettings keeps the chosen printer between printing and page setup.
         PrintDialog.PrinterSettings = printSettings
-        PrintDialog.ShowDialog()
+        If PrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintDocument.PrinterSettings = PrintDialog.PrinterSettings
         PrintDocument.DefaultPageSettings = pageSettings
         PrintDocument.Print()
@@ -993,8 +1031,9 @@ Public Class Form1
         cFile = cFile.Replace("""", "")
         If cFile.Length > 0 Then
             If System.IO.File.Exists(cFile) Then
-                Open(cFile)
+                ' The path is set first, so Open can clear it when the file loses elements.
                 curFilePath = cFile
+                Open(cFile)
             End If
         End If
     End Sub
@@ -1059,8 +1098,7 @@ L0:
     End Sub
 
     Private Sub fmSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmSaveAs.Click
-        SFD.ShowDialog()
-        If SFD.FileName <> "" Then
+        If SFD.ShowDialog() = DialogResult.OK AndAlso SFD.FileName <> "" Then
             Save(SFD.FileName)
             curFilePath = SFD.FileName
         End If
@@ -1074,6 +1112,8 @@ L0:
             Select Case ShowSavePrompt()
                 Case MsgBoxResult.Yes
                     fmSave_Click(sender, New EventArgs())
+                    ' A save that failed or was cancelled keeps the window open.
+                    e.Cancel = modified
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
@@ -1086,6 +1126,7 @@ L0:
         Dim curE As New Entity("Untitled", modelHeight * modelRatio / 2 - 1, modelHeight / 2 - 1, 3, 2)
         objects.Add(curE)
         EditEntity(curE)
+        modified = True
     End Sub
 
     Private Sub fmNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmNew.Click
@@ -1093,7 +1134,7 @@ L0:
             Select Case ShowSavePrompt()
                 Case MsgBoxResult.Yes
                     fmSave_Click(sender, New EventArgs())
-                    NewDocument()
+                    If Not modified Then NewDocument()
                 Case MsgBoxResult.No
                     NewDocument()
                 ' Cancel leaves the current document untouched.
@@ -1123,6 +1164,7 @@ L0:
         Dim curE As New MultiJoin("Untitled", modelHeight * modelRatio / 2 - 1, modelHeight / 2 - 1)
         objects.Add(curE)
         EditMultijoin(curE)
+        modified = True
     End Sub
     Public Sub ConvertEntity2Table(ByVal e As Entity)
         Dim t As New Table

@@ -33,12 +33,13 @@ Public Class Label
         height = g.MeasureString(caption, font).Height / unitSize.Height
         Dim backRect As Rectangle
         If backing Then
-            backRect = New Rectangle((x * unitSize.Width), _
-            (y * unitSize.Height), _
+            backRect = New Rectangle(clip.X + (x * unitSize.Width), _
+            clip.Y + (y * unitSize.Height), _
             (width * unitSize.Width), (Me.height * unitSize.Height))
             g.FillRectangle(backBrush, backRect)
         End If
         g.DrawString(caption, font, System.Drawing.Brushes.Black, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height)
+        font.Dispose()
     End Sub
 
     Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer Implements CanvasObject.checkClick

@@ -66,7 +66,7 @@ Public Class MultiJoin
         If unitSize.Width < 1 Or unitSize.Height < 1 Then Exit Sub
         halfHeight = Height / 2
         halfWidth = Width / 2
-        g.FillRectangle(System.Drawing.Brushes.White, x, y, Width, Height)
+        g.FillRectangle(System.Drawing.Brushes.White, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, Width * unitSize.Width, Height * unitSize.Height)
         points(0).X = x
         points(0).Y = y + halfHeight
         points(1).X = x + halfWidth
@@ -96,6 +96,8 @@ Public Class MultiJoin
             ' Converted to grid units for vertical centring on the next line.
             height = g.MeasureString(Name, titleFont).Height / unitSize.Height
             g.DrawString(Name, titleFont, System.Drawing.Brushes.Blue, rightEdge, clip.Y + ((y + (Me.Height - height) / 2) * unitSize.Height))
+            titleFont.Dispose()
+            font.Dispose()
         End If
     End Sub
 

@@ -101,11 +101,11 @@ Public Class Table : Implements CanvasObject
         'drawing onto the canvas
         g.FillRectangle(Brushes.White, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'background of table
         g.FillRectangle(Brushes.AliceBlue, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, unitSize.Height) 'title background
-        g.DrawRectangle(New Pen(Color.Black), clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'border of table
-        g.DrawLine(New Pen(Color.Black), clip.X + x * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + width) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height) 'lower edge of title
+        g.DrawRectangle(Pens.Black, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'border of table
+        g.DrawLine(Pens.Black, clip.X + x * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + width) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height) 'lower edge of title
         ' The divider sits 3 units from the left, matching the +3 used in the width calculation
         ' and the x offset of the column name text.
-        g.DrawLine(New Pen(Color.Black), clip.X + (x + 3) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
+        g.DrawLine(Pens.Black, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
         Dim lx_int As Integer
         lx_int = clip.X + x * unitSize.Width + (width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2 'adjusting the x so the title appears in a centered position
         g.DrawString(Name, titleFont, Brushes.Black, lx_int, clip.Y + (y + 0.1) * unitSize.Height) 'title text
@@ -156,6 +156,10 @@ Public Class Table : Implements CanvasObject
             End If
             rowOffset = rowOffset + 1
         Next
+        titleFont.Dispose()
+        PKFont.Dispose()
+        secFont.Dispose()
+        minorFont.Dispose()
     End Sub
 
     Public Function checkClick(ByVal unitSize As Rectangle, ByVal globalX As Integer, ByVal globalY As Integer) As Integer Implements CanvasObject.checkClick
@@ -171,10 +175,11 @@ Public Class Table : Implements CanvasObject
         End If
         globalY = globalY - (y * unitSize.Height)
         Dim result As Int16
-        ' Assigning to Int16 rounds the quotient to the nearest whole number, with ties going to
-        ' even. For example, 50 px below the top with 20 px rows gives 2.5, which becomes 2.
-        result = globalY / unitSize.Height 'giving index of the clicked row
-        ' With no columns this gives -1, and the check below turns that into 0.
+        ' Int takes the whole rows above the point and the title row is taken off, so 50 px below
+        ' the top with 20 px rows is row 2, the second column, index 1.
+        result = Int(globalY / unitSize.Height) - 1 'giving index of the clicked column
+        ' With no columns, or on the title row, this gives -1, and the check below turns that into
+        ' 0.
         If result >= columns.Count Then
             result = columns.Count - 1
         Else

@@ -31,9 +31,8 @@ Public Class frmQueryWindow
 
     Public Sub SaveAs()
         'saves the current query to a new location
-        SFD.ShowDialog()
-        ' An empty file name means no file was chosen.
-        If SFD.FileName.Length > 0 Then
+        ' A cancelled dialog or an empty file name means no file was chosen.
+        If SFD.ShowDialog() = DialogResult.OK AndAlso SFD.FileName.Length > 0 Then
             SaveFile(SFD.FileName)
             ' Later Save clicks write here without prompting.
             filePath = SFD.FileName

@@ -76,6 +76,8 @@ Public Class frmReference
     Public Sub AddReference()
         Dim refName As String
         Dim ref As Referable
+        ' With no object chosen there is nothing to join to.
+        If cmbTables.SelectedIndex = -1 Then Exit Sub
         If cmbColumns.Visible Then 'we have a field
             ' A column is looked up by table and column joined with a dot, e.g. "Orders" and "Id"
             ' give "Orders.Id".
@@ -84,6 +86,8 @@ Public Class frmReference
         Else 'we have a table
             ref = ownerF.FindReference(cmbTables.SelectedItem)
         End If
+        ' A table chosen without one of its columns names nothing.
+        If ref Is Nothing Then Exit Sub
         ' The link is stored on both sides, so the target also lists this item as a referer.
         setRef.References.Add(ref)
         ref.Referers.Add(setRef)

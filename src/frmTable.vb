@@ -49,6 +49,8 @@ Public Class frmTable
     End Sub
 
     Private Sub lstColumns_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstColumns.SelectedIndexChanged
+        ' Clearing the list leaves no row selected.
+        If lstColumns.SelectedIndex = -1 Then Exit Sub
         EnableColumnsControls(True)
         ' List rows are filled in the same order as curTable.columns, so the list index is the
         ' column index.
@@ -79,6 +81,8 @@ Public Class frmTable
         curTable.height -= 1
         curcol = curTable.columns(lstColumns.SelectedIndex)
         curTable.removeColumn(curcol)
+        ' Joins to and from the removed column go with it.
+        ownerF.Unlink(curcol)
         FillColumnsList()
     End Sub
 
@@ -99,8 +103,8 @@ Public Class frmTable
         If lstColumns.SelectedIndex > -1 Then
             curcol.PK = chkPK.Checked
             If chkPK.Checked Then
-                ' A primary key implies not-null and unique. The not-null handler copies the new
-                ' state into curcol.
+                ' A primary key implies not-null and unique. The not-null and unique handlers copy
+                ' the new state into curcol.
                 chkNotNull.Checked = True
                 chkUnique.Checked = True
             Else
@@ -130,9 +134,9 @@ Public Class frmTable
         curTable.height += 1
         curTable.AddColumn(c)
         FillColumnsList()
-        ' Selecting by name picks the first "Untitled" row if there are several. Selecting raises
-        ' SelectedIndexChanged, which loads curcol.
-        lstColumns.SelectedItem = c.Name
+        ' Rows follow curTable.columns, so the new column's index is its row even when other rows
+        ' are also "Untitled". Selecting raises SelectedIndexChanged, which loads curcol.
+        lstColumns.SelectedIndex = curTable.columns.IndexOf(c)
         txtCName.Focus()
     End Sub
 
@@ -161,7 +165,7 @@ Public Class frmTable
         curcol.NotNull = chkNotNull.Checked
     End Sub
 
-    Private Sub chkUnique_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUnique.Click
+    Private Sub chkUnique_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUnique.CheckedChanged
         curcol.UniqueValues = chkUnique.Checked
     End Sub
 End Class

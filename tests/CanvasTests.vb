@@ -82,10 +82,18 @@ Public Class CanvasTests
                         End Sub)
         f.MenuItem6.PerformClick()
         AssertAnswered()
-        Dim landscape As Boolean
-        AddHandler f.PrintDocument.PrintPage, Sub(sender, e) landscape = e.PageSettings.Landscape
-        Answer(Of Form)()
+        Dim landscape, printed As Boolean
+        AddHandler f.PrintDocument.PrintPage, Sub(sender, e)
+                                                  landscape = e.PageSettings.Landscape
+                                                  printed = True
+                                              End Sub
+        ' Cancel in the print dialog prints nothing.
+        Answer(Of Form)(Pressed("Cancel"))
         f.cdmPrint.PerformClick()
+        Assert.False(printed)
+        Answer(Of Form)(Pressed("OK"))
+        f.cdmPrint.PerformClick()
+        AssertAnswered()
         Dim page As Bitmap = DirectCast(f.PrintDocument.PrintController, PreviewPrintController).GetPreviewPageInfo()(0).Image
         Assert.True(landscape)
         ' The tables stand in the top third of the canvas; nothing is drawn below them.
@@ -129,18 +137,26 @@ Public Class MouseTests
     <Fact>
     Public Sub AddLabelAndAddMultipleJoinTakeTheTypedNames()
         Dim f As New Form1
-        Answer(Of Form)(Typed("Billing"))
-        f.MenuItem8.PerformClick()
+        f.Show()
         Answer(Of Form)(Typed("Buys"))
         f.emMultiJoin.PerformClick()
+        ' The new join is a change that closing offers to save.
+        Answer(Of Form)(Pressed("Cancel"))
+        f.Close()
+        Answer(Of Form)(Typed("Billing"))
+        f.MenuItem8.PerformClick()
         AssertAnswered()
-        Assert.Equal("Billing", DirectCast(f.objects(0), Label).caption)
-        Assert.Equal("Buys", DirectCast(f.objects(1), MultiJoin).Name)
+        Assert.False(f.IsDisposed)
+        Assert.Equal("Buys", DirectCast(f.objects(0), MultiJoin).Name)
+        Assert.Equal("Billing", DirectCast(f.objects(1), Label).caption)
+        Answer(Of Form)(Pressed("No"))
+        f.Close()
+        AssertAnswered()
     End Sub
 
     <Fact>
     Public Sub RemoveItemDeletesTheObjectPressedOnlyWhenConfirmed()
-        Dim f As Form1 = Canvas(LabelXml)
+        Dim f As Form1 = Canvas(LabelXml, TablesXml)
         Dim l As Label = f.objects(0)
         Answer(Of Form)(Pressed("No"))
         f.MenuItem5.PerformClick()
@@ -150,7 +166,15 @@ Public Class MouseTests
         f.MenuItem5.PerformClick()
         Mouse(f, "OnMouseDown", 50, 10)
         AssertAnswered()
-        Assert.Empty(f.objects)
+        Assert.False(f.objects.Contains(l))
+        ' A deleted table takes the joins to its columns with it.
+        Dim fk As Column = DirectCast(f.objects(1), Table).columns(1)
+        Answer(Of Form)(Pressed("Yes"))
+        f.MenuItem5.PerformClick()
+        Mouse(f, "OnMouseDown", 50, 60)
+        AssertAnswered()
+        Assert.Equal(1, f.objects.Count)
+        Assert.Empty(fk.References)
     End Sub
 
     <Fact>

@@ -13,6 +13,9 @@ Public Class DialogTests
         Answer(Of frmTable)(Sub(d)
                                 d.txtName.Text = "Line Item"
                                 d.cmdAddField.PerformClick()
+                                d.cmbType.Text = "Date"
+                                ' The new column is the one edited, not the older "Untitled".
+                                d.cmdAddField.PerformClick()
                                 d.txtCName.Text = "Customer"
                                 d.cmbType.Text = "Integer"
                                 d.chkPK.Checked = True
@@ -22,10 +25,30 @@ Public Class DialogTests
         AssertAnswered()
         Dim t As Table = f.objects(2)
         Assert.Equal("Line_Item", t.Name)
-        Dim c As Column = t.columns.Cast(Of Column)().Single()
+        Dim c As Column = t.columns(0)
         Assert.Equal("Integer", c.type)
-        Assert.True(c.PK And c.NotNull And c.FK)
+        Assert.True(c.PK And c.NotNull And c.UniqueValues And c.FK)
+        Assert.Equal("Date", DirectCast(t.columns(1), Column).type)
         Assert.Same(f.FindReference("Customer.Id"), c.References(0))
+    End Sub
+
+    <Fact>
+    Public Sub JoinWithNoObjectOrNoColumnChosenAddsNoJoin()
+        Dim f As Form1 = OpenDrawing(TablesXml)
+        Dim name As Column = DirectCast(f.objects(0), Table).columns(1)
+        Answer(Of frmTable)(Sub(d)
+                                d.lstColumns.SelectedIndex = 1
+                                Answer(Of frmReference)(Sub(r) r.cmdOK.PerformClick())
+                                d.cmdJoin.PerformClick()
+                                Answer(Of frmReference)(Sub(r)
+                                                            r.cmbTables.SelectedItem = "Orders"
+                                                            r.cmdOK.PerformClick()
+                                                        End Sub)
+                                d.cmdJoin.PerformClick()
+                            End Sub)
+        f.EditTable(f.objects(0))
+        AssertAnswered()
+        Assert.Empty(name.References)
     End Sub
 
     <Fact>
@@ -101,8 +124,14 @@ Public Class DialogTests
         Dim enabled As Boolean
         Dim script As String = Nothing
         Dim saved As String = IO.Path.GetTempFileName()
+        Dim cancelled As String = Nothing
         Answer(Of frmQueryWindow)(Sub(q)
                                       script = q.txtQuery.Text
+                                      ' Save As cancelled writes nothing, not even to the file chosen before.
+                                      q.SFD.FileName = saved
+                                      Answer(Of Form)(Pressed("Cancel"), "Save As")
+                                      q.fmSaveAs.PerformClick()
+                                      cancelled = File.ReadAllText(saved)
                                       q.SaveFile(saved)
                                   End Sub)
         Answer(Of frmSQL)(Sub(d)
@@ -114,6 +143,7 @@ Public Class DialogTests
         f.psGenerateSQL.PerformClick()
         AssertAnswered()
         Assert.True(enabled)
+        Assert.Equal("", cancelled)
         Assert.StartsWith("/*Generated for MySQL based databases.*/" & vbCrLf & "START TRANSACTION;" & vbCrLf & "CREATE TABLE Customer(", script)
         Assert.Contains("CONSTRAINT PK_Customer PRIMARY KEY (Id));", script)
         Assert.Contains("ALTER TABLE Orders" & vbCrLf & "ADD CONSTRAINT FK_Orders_CustomerId FOREIGN KEY (CustomerId) REFERENCES Customer(Id) ON UPDATE SET NULL ON DELETE CASCADE;", script)

@@ -36,14 +36,15 @@ Friend Module Drawing
     End Function
 
     ''' <summary>
-    ''' Runs answer on the first dialog of type T that is shown from now on, then closes it.
+    ''' Runs answer on the first dialog of type T, and with this title if one is given, that is
+    ''' shown from now on, then closes it.
     ''' </summary>
-    Public Sub Answer(Of T As Form)(Optional ByVal answer As Action(Of T) = Nothing)
+    Public Sub Answer(Of T As Form)(Optional ByVal answer As Action(Of T) = Nothing, Optional ByVal title As String = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         waiting.Add(timer)
         AddHandler timer.Tick, _
             Sub()
-                Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not TypeOf x Is Form1)
+                Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not TypeOf x Is Form1 AndAlso (title Is Nothing OrElse x.Text = title))
                 If d Is Nothing Then Return
                 timer.Stop()
                 waiting.Remove(timer)

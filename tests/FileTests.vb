@@ -14,6 +14,12 @@ Public Class FileTests
                 Assert.Equal({"Money", "Text"}, f.TypeSet)
                 Assert.True(item.Checked)
                 Assert.False(f.DataTypeSetMenu.MenuItems(0).Checked)
+                ' A drawing saved with the set loads it again.
+                f.DataTypeSetMenu.MenuItems(0).PerformClick()
+                Dim drawing As String = IO.Path.GetTempFileName()
+                File.WriteAllText(drawing, "<Schema width=""20"" height=""15"" typeSet=""Tiny"" />")
+                f.Open(drawing)
+                Assert.Equal({"Money", "Text"}, f.TypeSet)
             End Using
         Finally
             File.Delete(dts)
@@ -40,6 +46,12 @@ Public Class FileTests
         Assert.True(product.Fields(0).PK)
         Assert.Same(f.objects(4), product.References(0))
         Assert.True(DirectCast(f.objects(4), MultiJoin).Referers.Contains(product))
+    End Sub
+
+    <Fact>
+    Public Sub OpenDropsAJoinToAColumnThatIsNotThere()
+        Dim f As Form1 = OpenDrawing(TablesXml.Replace("Customer.Id", "Customer.Code"))
+        Assert.Empty(DirectCast(f.objects(1), Table).columns(1).References)
     End Sub
 
     <Fact>
@@ -105,5 +117,46 @@ Public Class FileTests
         AssertAnswered()
         Assert.True(f.IsDisposed)
         Assert.Equal(saved, File.ReadAllText(path))
+    End Sub
+
+    <Fact>
+    Public Sub CancelledOrFailedFileCommandsKeepTheChanges()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        Dim path As String = IO.Path.Combine(folder, "drawing.dsx")
+        File.WriteAllText(path, "<Schema width=""24"" height=""18"">" & TablesXml & "</Schema>")
+        Dim f As Form1 = Opened(path)
+        Drag(f, 50, 60, 100, 100)
+        ' Open cancelled, then a file chosen but its save prompt cancelled.
+        Answer(Of Form)(Pressed("Cancel"))
+        f.fmOpen.PerformClick()
+        Answer(Of Form)(Sub(d)
+                            Answer(Of Form)(Pressed("Cancel"))
+                            Pressed("Open")(d)
+                        End Sub)
+        f.fmOpen.PerformClick()
+        AssertAnswered()
+        Assert.Equal(5, DirectCast(f.objects(0), Table).x)
+        ' Save As cancelled writes nothing, not even to the file chosen before.
+        Dim original As String = File.ReadAllText(path)
+        f.SFD.FileName = path
+        Answer(Of Form)(Pressed("Cancel"))
+        f.fmSaveAs.PerformClick()
+        AssertAnswered()
+        Assert.Equal(original, File.ReadAllText(path))
+        ' A save into a folder that has gone says so, and closing with Yes then keeps the window.
+        IO.Directory.Delete(folder, True)
+        Answer(Of Form)(Pressed("OK"))
+        f.fmSave.PerformClick()
+        Answer(Of Form)(Sub(d)
+                            Answer(Of Form)(Pressed("OK"))
+                            Pressed("Yes")(d)
+                        End Sub)
+        f.Close()
+        AssertAnswered()
+        Assert.False(f.IsDisposed)
+        Answer(Of Form)(Pressed("No"))
+        f.Close()
+        AssertAnswered()
     End Sub
 End Class
