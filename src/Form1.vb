@@ -964,15 +964,7 @@ Public Class Form1
     Private Sub fmOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmOpen.Click
         If OFD.ShowDialog() = DialogResult.OK AndAlso OFD.FileName <> "" Then
             ' Unsaved changes are offered for saving first, as for a new document.
-            If modified Then
-                Select Case ShowSavePrompt()
-                    Case MsgBoxResult.Yes
-                        fmSave_Click(sender, New EventArgs())
-                        If modified Then Exit Sub
-                    Case MsgBoxResult.Cancel
-                        Exit Sub
-                End Select
-            End If
+            If Not MayDiscardChanges() Then Exit Sub
             curFilePath = OFD.FileName
             Open(OFD.FileName)
         End If
@@ -1108,16 +1100,7 @@ L0:
     ''' Yes saves and then closes, Cancel keeps the window open, and No closes without saving.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        If modified Then
-            Select Case ShowSavePrompt()
-                Case MsgBoxResult.Yes
-                    fmSave_Click(sender, New EventArgs())
-                    ' A save that failed or was cancelled keeps the window open.
-                    e.Cancel = modified
-                Case MsgBoxResult.Cancel
-                    e.Cancel = True
-            End Select
-        End If
+        e.Cancel = Not MayDiscardChanges()
     End Sub
 
     Private Sub emEntity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles emEntity.Click
@@ -1130,24 +1113,28 @@ L0:
     End Sub
 
     Private Sub fmNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmNew.Click
-        If modified Then
-            Select Case ShowSavePrompt()
-                Case MsgBoxResult.Yes
-                    fmSave_Click(sender, New EventArgs())
-                    If Not modified Then NewDocument()
-                Case MsgBoxResult.No
-                    NewDocument()
-                ' Cancel leaves the current document untouched.
-                Case Else
-                    Exit Sub
-            End Select
-        Else
-            NewDocument()
-        End If
+        ' Cancel leaves the current document untouched.
+        If MayDiscardChanges() Then NewDocument()
     End Sub
 
     Public Function ShowSavePrompt() As MsgBoxResult
         Return MsgBox("Would you like to save before exiting?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Save?")
+    End Function
+
+    ''' <summary>
+    ''' Asks before the drawing is closed or replaced. True when nothing is unsaved, on No, or when
+    ''' Yes saved it; False on Cancel, or when the save failed or was cancelled.
+    ''' </summary>
+    Private Function MayDiscardChanges() As Boolean
+        If Not modified Then Return True
+        Select Case ShowSavePrompt()
+            Case MsgBoxResult.Yes
+                fmSave_Click(Me, New EventArgs())
+                Return Not modified
+            Case MsgBoxResult.No
+                Return True
+        End Select
+        Return False
     End Function
 
     Public Sub NewDocument()
