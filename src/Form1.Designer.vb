@@ -17,27 +17,27 @@ Partial Class Form1
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents fmSave As System.Windows.Forms.MenuItem
     Friend WithEvents fmOpen As System.Windows.Forms.MenuItem
-    Friend WithEvents cdmPrint As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents fmPrint As System.Windows.Forms.MenuItem
+    Friend WithEvents CanvasMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents cmSize As System.Windows.Forms.MenuItem
     Friend WithEvents cmBounds As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents psAddTable As System.Windows.Forms.MenuItem
+    Friend WithEvents cmRemoveItem As System.Windows.Forms.MenuItem
     Friend WithEvents SFD As System.Windows.Forms.SaveFileDialog
     Friend WithEvents OFD As System.Windows.Forms.OpenFileDialog
     Friend WithEvents PrintDocument As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog As System.Windows.Forms.PrintDialog
     Friend WithEvents cmArrows As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents cmSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents PageSetupDialog As System.Windows.Forms.PageSetupDialog
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents fmPageSetup As System.Windows.Forms.MenuItem
+    Friend WithEvents cmAddLabel As System.Windows.Forms.MenuItem
+    Friend WithEvents HelpMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents hmAbout As System.Windows.Forms.MenuItem
     Friend WithEvents DataTypeSetMenu As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents fmSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents fmSaveAs As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+    Friend WithEvents ERDMenu As System.Windows.Forms.MenuItem
     Friend WithEvents emEntity As System.Windows.Forms.MenuItem
     Friend WithEvents menFile As System.Windows.Forms.MenuItem
     Friend WithEvents fmNew As System.Windows.Forms.MenuItem
@@ -54,25 +54,25 @@ Partial Class Form1
         Me.fmOpen = New System.Windows.Forms.MenuItem
         Me.fmSave = New System.Windows.Forms.MenuItem
         Me.fmSaveAs = New System.Windows.Forms.MenuItem
-        Me.MenuItem13 = New System.Windows.Forms.MenuItem
-        Me.cdmPrint = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.fmSeparator = New System.Windows.Forms.MenuItem
+        Me.fmPrint = New System.Windows.Forms.MenuItem
+        Me.fmPageSetup = New System.Windows.Forms.MenuItem
+        Me.CanvasMenu = New System.Windows.Forms.MenuItem
+        Me.cmSize = New System.Windows.Forms.MenuItem
         Me.cmBounds = New System.Windows.Forms.MenuItem
         Me.cmArrows = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
-        Me.MenuItem12 = New System.Windows.Forms.MenuItem
+        Me.cmSeparator = New System.Windows.Forms.MenuItem
+        Me.cmAddLabel = New System.Windows.Forms.MenuItem
+        Me.cmRemoveItem = New System.Windows.Forms.MenuItem
+        Me.ERDMenu = New System.Windows.Forms.MenuItem
         Me.emEntity = New System.Windows.Forms.MenuItem
         Me.emMultiJoin = New System.Windows.Forms.MenuItem
         Me.SchemaMenu = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.psAddTable = New System.Windows.Forms.MenuItem
         Me.DataTypeSetMenu = New System.Windows.Forms.MenuItem
         Me.psGenerateSQL = New System.Windows.Forms.MenuItem
-        Me.MenuItem9 = New System.Windows.Forms.MenuItem
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem
+        Me.HelpMenu = New System.Windows.Forms.MenuItem
+        Me.hmAbout = New System.Windows.Forms.MenuItem
         Me.SFD = New System.Windows.Forms.SaveFileDialog
         Me.OFD = New System.Windows.Forms.OpenFileDialog
         Me.PrintDocument = New System.Drawing.Printing.PrintDocument
@@ -81,12 +81,12 @@ Partial Class Form1
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menFile, Me.MenuItem2, Me.MenuItem12, Me.SchemaMenu, Me.MenuItem9})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menFile, Me.CanvasMenu, Me.ERDMenu, Me.SchemaMenu, Me.HelpMenu})
         '
         'menFile
         '
         Me.menFile.Index = 0
-        Me.menFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.fmNew, Me.fmOpen, Me.fmSave, Me.fmSaveAs, Me.MenuItem13, Me.cdmPrint, Me.MenuItem6})
+        Me.menFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.fmNew, Me.fmOpen, Me.fmSave, Me.fmSaveAs, Me.fmSeparator, Me.fmPrint, Me.fmPageSetup})
         Me.menFile.Text = "&File"
         '
         'fmNew
@@ -113,32 +113,32 @@ Partial Class Form1
         Me.fmSaveAs.Shortcut = System.Windows.Forms.Shortcut.F12
         Me.fmSaveAs.Text = "Save As"
         '
-        'MenuItem13
+        'fmSeparator
         '
-        Me.MenuItem13.Index = 4
-        Me.MenuItem13.Text = "-"
+        Me.fmSeparator.Index = 4
+        Me.fmSeparator.Text = "-"
         '
-        'cdmPrint
+        'fmPrint
         '
-        Me.cdmPrint.Index = 5
-        Me.cdmPrint.Shortcut = System.Windows.Forms.Shortcut.CtrlP
-        Me.cdmPrint.Text = "&Print"
+        Me.fmPrint.Index = 5
+        Me.fmPrint.Shortcut = System.Windows.Forms.Shortcut.CtrlP
+        Me.fmPrint.Text = "&Print"
         '
-        'MenuItem6
+        'fmPageSetup
         '
-        Me.MenuItem6.Index = 6
-        Me.MenuItem6.Text = "Page Setup"
+        Me.fmPageSetup.Index = 6
+        Me.fmPageSetup.Text = "Page Setup"
         '
-        'MenuItem2
+        'CanvasMenu
         '
-        Me.MenuItem2.Index = 1
-        Me.MenuItem2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem3, Me.cmBounds, Me.cmArrows, Me.MenuItem7, Me.MenuItem8, Me.MenuItem5})
-        Me.MenuItem2.Text = "Canvas"
+        Me.CanvasMenu.Index = 1
+        Me.CanvasMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.cmSize, Me.cmBounds, Me.cmArrows, Me.cmSeparator, Me.cmAddLabel, Me.cmRemoveItem})
+        Me.CanvasMenu.Text = "Canvas"
         '
-        'MenuItem3
+        'cmSize
         '
-        Me.MenuItem3.Index = 0
-        Me.MenuItem3.Text = "&Size"
+        Me.cmSize.Index = 0
+        Me.cmSize.Text = "&Size"
         '
         'cmBounds
         '
@@ -152,27 +152,27 @@ Partial Class Form1
         Me.cmArrows.Index = 2
         Me.cmArrows.Text = "Show Arrows"
         '
-        'MenuItem7
+        'cmSeparator
         '
-        Me.MenuItem7.Index = 3
-        Me.MenuItem7.Text = "-"
+        Me.cmSeparator.Index = 3
+        Me.cmSeparator.Text = "-"
         '
-        'MenuItem8
+        'cmAddLabel
         '
-        Me.MenuItem8.Index = 4
-        Me.MenuItem8.Text = "Add Label"
+        Me.cmAddLabel.Index = 4
+        Me.cmAddLabel.Text = "Add Label"
         '
-        'MenuItem5
+        'cmRemoveItem
         '
-        Me.MenuItem5.Index = 5
-        Me.MenuItem5.Shortcut = System.Windows.Forms.Shortcut.CtrlR
-        Me.MenuItem5.Text = "Remove Item (Click on target)"
+        Me.cmRemoveItem.Index = 5
+        Me.cmRemoveItem.Shortcut = System.Windows.Forms.Shortcut.CtrlR
+        Me.cmRemoveItem.Text = "Remove Item (Click on target)"
         '
-        'MenuItem12
+        'ERDMenu
         '
-        Me.MenuItem12.Index = 2
-        Me.MenuItem12.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.emEntity, Me.emMultiJoin})
-        Me.MenuItem12.Text = "ERD"
+        Me.ERDMenu.Index = 2
+        Me.ERDMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.emEntity, Me.emMultiJoin})
+        Me.ERDMenu.Text = "ERD"
         '
         'emEntity
         '
@@ -189,14 +189,14 @@ Partial Class Form1
         'SchemaMenu
         '
         Me.SchemaMenu.Index = 3
-        Me.SchemaMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem4, Me.DataTypeSetMenu, Me.psGenerateSQL})
+        Me.SchemaMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.psAddTable, Me.DataTypeSetMenu, Me.psGenerateSQL})
         Me.SchemaMenu.Text = "Physical Schema"
         '
-        'MenuItem4
+        'psAddTable
         '
-        Me.MenuItem4.Index = 0
-        Me.MenuItem4.Shortcut = System.Windows.Forms.Shortcut.CtrlT
-        Me.MenuItem4.Text = "Add Table"
+        Me.psAddTable.Index = 0
+        Me.psAddTable.Shortcut = System.Windows.Forms.Shortcut.CtrlT
+        Me.psAddTable.Text = "Add Table"
         '
         'DataTypeSetMenu
         '
@@ -208,16 +208,16 @@ Partial Class Form1
         Me.psGenerateSQL.Index = 2
         Me.psGenerateSQL.Text = "Generate SQL Script..."
         '
-        'MenuItem9
+        'HelpMenu
         '
-        Me.MenuItem9.Index = 4
-        Me.MenuItem9.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem10})
-        Me.MenuItem9.Text = "Help"
+        Me.HelpMenu.Index = 4
+        Me.HelpMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.hmAbout})
+        Me.HelpMenu.Text = "Help"
         '
-        'MenuItem10
+        'hmAbout
         '
-        Me.MenuItem10.Index = 0
-        Me.MenuItem10.Text = "About"
+        Me.hmAbout.Index = 0
+        Me.hmAbout.Text = "About"
         '
         'SFD
         '

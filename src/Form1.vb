@@ -460,7 +460,7 @@ Public Class Form1
 
 #End Region
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+    Private Sub cmSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmSize.Click
         Dim d As New frmCanvasSize
         d.Display(Me)
         Repaint()
@@ -519,7 +519,7 @@ Public Class Form1
         deleting = False
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub psAddTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles psAddTable.Click
         modified = True
         Dim t As Table
         t = New Table("Untitled", 1, 1, 8, 1)
@@ -540,7 +540,7 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+    Private Sub cmRemoveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmRemoveItem.Click
         deleting = True
         modified = True
     End Sub
@@ -981,7 +981,7 @@ Public Class Form1
         PaintSchema(e.Graphics, clip)
     End Sub
 
-    Private Sub cdmPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cdmPrint.Click
+    Private Sub fmPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmPrint.Click
         ' Sharing printSettings keeps the chosen printer between printing and page setup.
         PrintDialog.PrinterSettings = printSettings
         If PrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
@@ -994,20 +994,20 @@ Public Class Form1
         cmArrows.Checked = Not cmArrows.Checked
         Repaint()
     End Sub
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub fmPageSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmPageSetup.Click
         PageSetupDialog.PrinterSettings = printSettings
         PageSetupDialog.PageSettings = pageSettings
         PageSetupDialog.ShowDialog()
     End Sub
 
-    Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+    Private Sub cmAddLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmAddLabel.Click
         Dim l As New Label("Untitled")
         objects.Add(l)
         EditLabel(l)
         modified = True
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
+    Private Sub hmAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles hmAbout.Click
         Dim about As New frmAbout
         about.Show()
     End Sub

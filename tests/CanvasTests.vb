@@ -63,12 +63,12 @@ Public Class CanvasTests
                                      d.numHeight.Value = 20
                                      d.cmdOK.PerformClick()
                                  End Sub)
-        f.MenuItem3.PerformClick()
+        f.cmSize.PerformClick()
         AssertAnswered()
         Assert.Equal(20, f.modelHeight)
         Assert.Equal(1.5, f.modelRatio, 4)
         Answer(Of frmCanvasSize)(Sub(d) d.numWidth.Value = 5)
-        f.MenuItem3.PerformClick()
+        f.cmSize.PerformClick()
         Assert.Equal(1.5, f.modelRatio, 4)
     End Sub
 
@@ -80,7 +80,7 @@ Public Class CanvasTests
                             Find(Of RadioButton)(d, "Landscape").Checked = True
                             Find(Of Button)(d, "OK").PerformClick()
                         End Sub)
-        f.MenuItem6.PerformClick()
+        f.fmPageSetup.PerformClick()
         AssertAnswered()
         Dim landscape, printed As Boolean
         AddHandler f.PrintDocument.PrintPage, Sub(sender, e)
@@ -89,10 +89,10 @@ Public Class CanvasTests
                                               End Sub
         ' Cancel in the print dialog prints nothing.
         Answer(Of Form)(Pressed("Cancel"))
-        f.cdmPrint.PerformClick()
+        f.fmPrint.PerformClick()
         Assert.False(printed)
         Answer(Of Form)(Pressed("OK"))
-        f.cdmPrint.PerformClick()
+        f.fmPrint.PerformClick()
         AssertAnswered()
         Dim page As Bitmap = DirectCast(f.PrintDocument.PrintController, PreviewPrintController).GetPreviewPageInfo()(0).Image
         Assert.True(landscape)
@@ -144,7 +144,7 @@ Public Class MouseTests
         Answer(Of Form)(Pressed("Cancel"))
         f.Close()
         Answer(Of Form)(Typed("Billing"))
-        f.MenuItem8.PerformClick()
+        f.cmAddLabel.PerformClick()
         AssertAnswered()
         Assert.False(f.IsDisposed)
         Assert.Equal("Buys", DirectCast(f.objects(0), MultiJoin).Name)
@@ -159,18 +159,18 @@ Public Class MouseTests
         Dim f As Form1 = Canvas(LabelXml, TablesXml)
         Dim l As Label = f.objects(0)
         Answer(Of Form)(Pressed("No"))
-        f.MenuItem5.PerformClick()
+        f.cmRemoveItem.PerformClick()
         Mouse(f, "OnMouseDown", 50, 10)
         Assert.Same(l, f.objects(0))
         Answer(Of Form)(Pressed("Yes"))
-        f.MenuItem5.PerformClick()
+        f.cmRemoveItem.PerformClick()
         Mouse(f, "OnMouseDown", 50, 10)
         AssertAnswered()
         Assert.False(f.objects.Contains(l))
         ' A deleted table takes the joins to its columns with it.
         Dim fk As Column = DirectCast(f.objects(1), Table).columns(1)
         Answer(Of Form)(Pressed("Yes"))
-        f.MenuItem5.PerformClick()
+        f.cmRemoveItem.PerformClick()
         Mouse(f, "OnMouseDown", 50, 60)
         AssertAnswered()
         Assert.Equal(1, f.objects.Count)

@@ -21,7 +21,7 @@ Public Class DialogTests
                                 d.chkPK.Checked = True
                                 d.cmdJoin.PerformClick()
                             End Sub)
-        f.MenuItem4.PerformClick()
+        f.psAddTable.PerformClick()
         AssertAnswered()
         Dim t As Table = f.objects(2)
         Assert.Equal("Line_Item", t.Name)
@@ -154,7 +154,7 @@ Public Class DialogTests
     <Fact>
     Public Sub AboutOpensAndItsButtonClosesIt()
         Dim f As New Form1
-        f.MenuItem10.PerformClick()
+        f.hmAbout.PerformClick()
         Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout)().Single()
         about.cmdOK.PerformClick()
         Assert.True(about.IsDisposed)
