@@ -1159,7 +1159,7 @@ L0:
         t.x = e.x
         t.y = e.y
         t.height = e.Height
-        t.width = e.Width + 3
+        t.width = e.Width + Table.PROP_OFFSET
         ' Joins that pointed to the entity are removed from their owners, so no References list
         ' still holds the removed entity.
         For Each r As Referable In e.Referers

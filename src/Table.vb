@@ -84,10 +84,10 @@ Public Class Table : Implements CanvasObject
                 colName = colName & ": " & i.type
             Else
             End If
-            ' Width in units is the text width plus 3 units for the PK/FK cell plus a 0.4 margin.
+            ' Width in units is the text width plus the PK/FK cell plus a 0.4 margin.
             ' For example, 150 px of text on 20 px units gives 7.5 + 3.4 = 10.9, which rounds up
             ' to a width of 11.
-            w = g.MeasureString(colName, secFont).Width / unitSize.Width + 3 + 0.4
+            w = g.MeasureString(colName, secFont).Width / unitSize.Width + PROP_OFFSET + 0.4
             If w > stringSize Then
                 stringSize = w
             Else
@@ -103,9 +103,9 @@ Public Class Table : Implements CanvasObject
         g.FillRectangle(Brushes.AliceBlue, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, unitSize.Height) 'title background
         g.DrawRectangle(Pens.Black, clip.X + x * unitSize.Width, clip.Y + y * unitSize.Height, width * unitSize.Width, height * unitSize.Height) 'border of table
         g.DrawLine(Pens.Black, clip.X + x * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + width) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height) 'lower edge of title
-        ' The divider sits 3 units from the left, matching the +3 used in the width calculation
-        ' and the x offset of the column name text.
-        g.DrawLine(Pens.Black, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + 3) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
+        ' The divider sits PROP_OFFSET units from the left, as in the width calculation and the x
+        ' offset of the column name text.
+        g.DrawLine(Pens.Black, clip.X + (x + PROP_OFFSET) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + PROP_OFFSET) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
         Dim lx_int As Integer
         lx_int = clip.X + x * unitSize.Width + (width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2 'adjusting the x so the title appears in a centered position
         g.DrawString(Name, titleFont, Brushes.Black, lx_int, clip.Y + (y + 0.1) * unitSize.Height) 'title text
@@ -139,7 +139,7 @@ Public Class Table : Implements CanvasObject
                 curFont = PKFont
             Else
             End If
-            g.DrawString(title, curFont, Brushes.Black, clip.X + (x + 3 + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'name
+            g.DrawString(title, curFont, Brushes.Black, clip.X + (x + PROP_OFFSET + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'name
             g.DrawString(notNull, curFont, Brushes.Black, clip.X + (x + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'PK literal
             ' The N and U markers share one right-aligned slot. U is drawn half a row lower than
             ' N.

@@ -75,8 +75,9 @@ Public Class frmSQL
     End Sub
 
     Private Sub cmbDialect_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDialect.SelectedIndexChanged
-        ' Index 3 is the "Oracle SQL" item; the update combo is moved to "Omit update action".
-        If cmbDialect.SelectedIndex = 3 Then
+        ' The dialect combo follows SQL_DIALECT; for Oracle the update combo is moved to "Omit update
+        ' action".
+        If cmbDialect.SelectedIndex = SQLGen.SQL_DIALECT.OracleSQL Then
             'Oracle - omit cascade
             cmbUpdate.SelectedIndex = 2
         End If
