@@ -65,7 +65,6 @@ Public Class Form1
     Private Const ARROW_WIDTH As Single = 0.15
     Private Const ARROW_HEIGHT As Single = 0.4
     Private Const PAGE_BORDER As Double = 0.03
-    Private Const B As String = "|"
 
 
     Public Sub Repaint()
@@ -361,7 +360,7 @@ Public Class Form1
     ''' same routes serve the screen and the printer.
     ''' </summary>
     Private Sub DrawLine(ByVal points() As PointF, ByVal g As Graphics, ByVal unitSize As Rectangle, ByVal arrow As Boolean, ByVal clip As Rectangle)
-        Dim tmpArrow(2) As PointF
+        Dim arrowHead(2) As PointF
         Dim vertical As Boolean = False
         Dim i As Int16
         For i = 1 To points.Length - 1
@@ -372,29 +371,29 @@ Public Class Form1
             ' The head follows the last segment: it points vertically if that segment moves more
             ' in Y than in X.
             vertical = Math.Abs(points(points.Length - 1).X - points(points.Length - 2).X) < Math.Abs(points(points.Length - 1).Y - points(points.Length - 2).Y)
-            tmpArrow(0) = points(points.Length - 1)
+            arrowHead(0) = points(points.Length - 1)
             If vertical Then
                 ' usgn is +1 or -1, the direction of travel, so the base of the head sits
                 ' ARROW_HEIGHT back along the line from the tip. At 28 pixels per unit the head is
                 ' about 11 pixels long and 8 wide.
                 usgn = (points(points.Length - 1).Y - points(points.Length - 2).Y) / Math.Abs(points(points.Length - 1).Y - points(points.Length - 2).Y)
-                tmpArrow(1).X = tmpArrow(0).X - ARROW_WIDTH
-                tmpArrow(2).X = tmpArrow(0).X + ARROW_WIDTH
-                tmpArrow(1).Y = tmpArrow(0).Y - ARROW_HEIGHT * usgn
-                tmpArrow(2).Y = tmpArrow(0).Y - ARROW_HEIGHT * usgn
+                arrowHead(1).X = arrowHead(0).X - ARROW_WIDTH
+                arrowHead(2).X = arrowHead(0).X + ARROW_WIDTH
+                arrowHead(1).Y = arrowHead(0).Y - ARROW_HEIGHT * usgn
+                arrowHead(2).Y = arrowHead(0).Y - ARROW_HEIGHT * usgn
             Else
                 usgn = (points(points.Length - 1).X - points(points.Length - 2).X) / Math.Abs(points(points.Length - 1).X - points(points.Length - 2).X)
-                tmpArrow(1).Y = tmpArrow(0).Y - ARROW_WIDTH
-                tmpArrow(2).Y = tmpArrow(0).Y + ARROW_WIDTH
-                tmpArrow(1).X = tmpArrow(0).X - ARROW_HEIGHT * usgn
-                tmpArrow(2).X = tmpArrow(0).X - ARROW_HEIGHT * usgn
+                arrowHead(1).Y = arrowHead(0).Y - ARROW_WIDTH
+                arrowHead(2).Y = arrowHead(0).Y + ARROW_WIDTH
+                arrowHead(1).X = arrowHead(0).X - ARROW_HEIGHT * usgn
+                arrowHead(2).X = arrowHead(0).X - ARROW_HEIGHT * usgn
             End If
             Dim j As Int16
             For j = 0 To 2
-                tmpArrow(j).X = tmpArrow(j).X * unitSize.Width + clip.X
-                tmpArrow(j).Y = tmpArrow(j).Y * unitSize.Height + clip.Y
+                arrowHead(j).X = arrowHead(j).X * unitSize.Width + clip.X
+                arrowHead(j).Y = arrowHead(j).Y * unitSize.Height + clip.Y
             Next
-            g.FillPolygon(Brushes.Black, tmpArrow)
+            g.FillPolygon(Brushes.Black, arrowHead)
         End If
     End Sub
 
@@ -807,7 +806,6 @@ Public Class Form1
         ' -- Parse nref and find reference object
         Dim n As String
         Dim rO As Referable
-        Dim i As Integer
         For Each n In obj.ReferenceNames
             If n <> "" Then
                 Try
@@ -816,7 +814,6 @@ Public Class Form1
                     ' reference to Nothing is kept.
                     rO.Referers.Add(obj)
                     obj.References.Add(rO)
-                    n = ""
                 Catch
                 End Try
             End If
@@ -1036,7 +1033,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Static DragTimer As Date
-        On Error GoTo L0
+        On Error GoTo MoveDone
         ' DragTimer throttles the drag: after each repaint, further moves are ignored until the
         ' time set below has passed.
         If dragging AndAlso DragTimer < Now() Then
@@ -1063,7 +1060,7 @@ Public Class Form1
             Repaint()
             DragTimer = DateAdd(DateInterval.Second, 0.5, Now)
         End If
-L0:
+MoveDone:
     End Sub
 
     ''' <summary>

@@ -3,7 +3,6 @@
 ''' </summary>
 Public Class MultiJoin
     Implements CanvasObject, Referable
-    Private Const WH_RATIO As Single = 4 / 3
     Private Const MJ_HEIGHT As Integer = 3
     Private Const MJ_WIDTH As Integer = 5
     ''' <summary>
@@ -56,7 +55,7 @@ Public Class MultiJoin
     End Property
 
     Public Sub Paint(ByVal g As System.Drawing.Graphics, ByVal unitSize As System.Drawing.Rectangle, ByVal backing As Boolean, ByVal clip As Rectangle) Implements CanvasObject.Paint
-        Dim font, titleFont As Font
+        Dim titleFont As Font
         Dim fontSize As Single
         Dim i As Short
         Dim points(3) As PointF
@@ -87,17 +86,15 @@ Public Class MultiJoin
             fontSize = unitSize.Height * 0.7
             If fontSize < 4 Then fontSize = 4
             titleFont = New Font("Arial", fontSize * 1.25, FontStyle.Regular, GraphicsUnit.Pixel)
-            font = New Font("Arial", fontSize, GraphicsUnit.Pixel)
-            Dim rightEdge As Single
-            Dim height As Single
+            Dim titleX As Single
+            Dim titleHeight As Single
             ' Centres the measured title across the marker's pixel width; the value is the text's
             ' left edge.
-            rightEdge = clip.X + Me.x * unitSize.Width + (Me.Width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2
+            titleX = clip.X + Me.x * unitSize.Width + (Me.Width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2
             ' Converted to grid units for vertical centring on the next line.
-            height = g.MeasureString(Name, titleFont).Height / unitSize.Height
-            g.DrawString(Name, titleFont, System.Drawing.Brushes.Blue, rightEdge, clip.Y + ((y + (Me.Height - height) / 2) * unitSize.Height))
+            titleHeight = g.MeasureString(Name, titleFont).Height / unitSize.Height
+            g.DrawString(Name, titleFont, System.Drawing.Brushes.Blue, titleX, clip.Y + ((y + (Me.Height - titleHeight) / 2) * unitSize.Height))
             titleFont.Dispose()
-            font.Dispose()
         End If
     End Sub
 

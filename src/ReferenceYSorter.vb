@@ -21,7 +21,6 @@ Public Class ReferenceYSorter : Implements IComparer
             Return -1
         ElseIf x.y > y.y Then
             Return 1
-        Else
         End If
         Return 0
     End Function

@@ -1,5 +1,3 @@
-Imports System.Math
-
 ''' <summary>
 ''' Builds the pre-export warning list and the CREATE script from the canvas objects.
 ''' </summary>
@@ -27,7 +25,6 @@ Module SQLGen
                     If Not FindType(col.type, typeList) Then
                         results.Add(New SchemaScriptError("Type of " & col.GetReferenceName & " was not found in current type set.", _
                                             SchemaScriptError.E_SEVERITY.Warning, SchemaScriptError.E_ERROR_TYPE.Other))
-                    Else
                     End If
                     If col.References.Count > 0 Then
                         For Each r As Referable In col.References
@@ -57,18 +54,15 @@ Module SQLGen
         ' "VARCHAR(50)" matches a type set entry "varchar(255)".
         If [type].IndexOfAny("(") > -1 Then
             [type] = [type].Substring(0, [type].IndexOf("("))
-        Else
         End If
         Dim myType As String, i As Integer
         For i = 0 To dataTypes.Length - 1
             myType = dataTypes(i)
             If myType.IndexOfAny("(") > -1 Then
                 myType = myType.Substring(0, myType.IndexOf("("))
-            Else
             End If
             If myType.ToLower = [type].ToLower Then
                 Return True
-            Else
             End If
         Next
         Return False
@@ -86,29 +80,29 @@ Module SQLGen
     Public Function GenerateCreateScript(ByVal objects As ArrayList, _
     ByVal fkUpdate As CASCADE_ACTION, ByVal fkDelete As CASCADE_ACTION, ByVal dialect As SQL_DIALECT) As String
         Dim outList As ArrayList = New ArrayList 'only tables will go into this
-        ' constraintPK holds the statement that opens a transaction. It is written before the
-        ' table section and again before the foreign key section.
-        Dim hasPK As Boolean, singleFK As ArrayList = New ArrayList
-        Dim content As String, constraintPK As String, refCol As Column
+        ' beginTransaction is written before the table section and again before the foreign key
+        ' section.
+        Dim hasPK As Boolean, fkColumns As ArrayList = New ArrayList
+        Dim content As String, beginTransaction As String, refCol As Column
 
-        Dim multiline As String = ""
+        Dim header As String = ""
         Dim ending As String = "COMMIT;" & vbCrLf
 
         ' Oracle opens no transaction but still ends each section with COMMIT. None writes
         ' neither.
         Select Case dialect
             Case SQL_DIALECT.None
-                constraintPK = ""
+                beginTransaction = ""
                 ending = ""
             Case SQL_DIALECT.TransactSQL
-                constraintPK = "BEGIN TRANSACTION;" & vbCrLf
-                multiline = "Generated for Microsoft SQL Server based databases."
+                beginTransaction = "BEGIN TRANSACTION;" & vbCrLf
+                header = "Generated for Microsoft SQL Server based databases."
             Case SQL_DIALECT.MySQL
-                constraintPK = "START TRANSACTION;" & vbCrLf
-                multiline = "Generated for MySQL based databases."
+                beginTransaction = "START TRANSACTION;" & vbCrLf
+                header = "Generated for MySQL based databases."
             Case SQL_DIALECT.OracleSQL
-                constraintPK = ""
-                multiline = "Generated for Oracle SQL. Please ensure autocommit is off to prevent a partial transaction from being commited."
+                beginTransaction = ""
+                header = "Generated for Oracle SQL. Please ensure autocommit is off to prevent a partial transaction from being commited."
         End Select
 
         For Each [cObj] As Object In objects
@@ -117,13 +111,12 @@ Module SQLGen
             If TypeOf [cObj] Is Table Then outList.Add([cObj])
         Next
 
-        If multiline.Length > 0 Then
+        If header.Length > 0 Then
             ' content starts as Nothing when there is no header. VB concatenation treats Nothing
             ' as an empty string.
-            content = "/*" & multiline & "*/" & vbCrLf
-        Else
+            content = "/*" & header & "*/" & vbCrLf
         End If
-        content = content & constraintPK
+        content = content & beginTransaction
         For Each tbl As Table In outList
             content = content & "CREATE TABLE " & tbl.Name & "("
             hasPK = False
@@ -131,42 +124,34 @@ Module SQLGen
                 content = content & vbCrLf & Col.Name & TAB & Col.type
                 If Col.NotNull = True Then
                     content = content & TAB & "NOT NULL"
-                Else
                 End If
                 If Col.UniqueValues = True Then
                     content = content & TAB & "UNIQUE"
-                Else
                 End If
                 ' A comma goes only between column definitions. The primary key constraint adds
                 ' its own leading comma.
                 If tbl.columns.IndexOf(Col) < tbl.columns.Count - 1 Then
                     content = content & ","
-                Else
                 End If
                 If Col.PK Then
                     hasPK = True
-                Else
                 End If
-                content = content
             Next
             If hasPK Then
                 'begin adding constraint list
-                Dim firstPK As Boolean = False
+                Dim afterFirstPK As Boolean = False
                 ' All PK columns of the table go into one composite constraint named PK_<table>.
                 content = content & "," & vbCrLf & "CONSTRAINT PK_" & tbl.Name & " PRIMARY KEY ("
                 For Each Col As Column In tbl.columns
                     If Col.PK Then
-                        If firstPK Then
+                        If afterFirstPK Then
                             content = content & ", "
-                        Else
                         End If
                         content = content & Col.Name
-                        firstPK = True
-                    Else
+                        afterFirstPK = True
                     End If
                 Next
                 content = content & ")"
-            Else
             End If
             content = content & ");" & vbCrLf & vbCrLf
 
@@ -176,15 +161,15 @@ Module SQLGen
         content = content & ending & vbCrLf
 
         content = content & "/*Foreign key constraints are created below*/" & vbCrLf
-        content = content & constraintPK
+        content = content & beginTransaction
         For Each tbl As Table In outList
-            singleFK.Clear()
+            fkColumns.Clear()
             For Each Col As Column In tbl.columns
-                If Col.References.Count > 0 Then singleFK.Add(Col)
+                If Col.References.Count > 0 Then fkColumns.Add(Col)
             Next
-            If singleFK.Count > 0 Then
+            If fkColumns.Count > 0 Then
                 content = content & "ALTER TABLE " & tbl.Name
-                For Each Col As Column In singleFK
+                For Each Col As Column In fkColumns
                     ' Only a column's first reference becomes a foreign key. The cast needs a
                     ' Column, which is why CheckObjects flags non-column references as Critical.
                     refCol = Col.References(0)
@@ -199,14 +184,11 @@ Module SQLGen
                     End If
 
                     content = content & " ON DELETE" & GetFKWord(fkDelete, Col.NotNull)
-                    If singleFK.IndexOf(Col) < singleFK.Count - 1 Then
+                    If fkColumns.IndexOf(Col) < fkColumns.Count - 1 Then
                         content = content & ","
-                    Else
                     End If
-                    content = content
                 Next
                 content = content & ";" & vbCrLf & vbCrLf
-            Else
             End If
         Next
         content = content & ending

@@ -19,7 +19,7 @@ Public Class SchemaScriptError : Implements IComparable
     ''' The shorter constructors leave severity at Warning and the error type at Other, its zero
     ''' value.
     ''' </summary>
-    Private mode As E_SEVERITY = E_SEVERITY.Warning
+    Private level As E_SEVERITY = E_SEVERITY.Warning
     Private probType As E_ERROR_TYPE
     Private desc As String
 
@@ -33,7 +33,7 @@ Public Class SchemaScriptError : Implements IComparable
     Public Sub New(ByVal description As String, ByVal severityLevel As E_SEVERITY, ByVal errType As E_ERROR_TYPE)
         Me.probType = errType
         Me.desc = description
-        Me.mode = severityLevel
+        Me.level = severityLevel
     End Sub
 
     ''' <summary>
@@ -44,7 +44,7 @@ Public Class SchemaScriptError : Implements IComparable
     ''' <remarks></remarks>
     Public Sub New(ByVal description As String, ByVal severityLevel As E_SEVERITY)
         Me.desc = description
-        Me.mode = severityLevel
+        Me.level = severityLevel
     End Sub
 
     ''' <summary>
@@ -75,10 +75,10 @@ Public Class SchemaScriptError : Implements IComparable
 
     Public Property Severity() As E_SEVERITY
         Get
-            Return mode
+            Return level
         End Get
         Set(ByVal Value As E_SEVERITY)
-            mode = Value
+            level = Value
         End Set
     End Property
 

@@ -57,19 +57,17 @@ Public Class Table : Implements CanvasObject
         If unitSize.Width < 1 Or unitSize.Height < 1 Then Return
         ' Text is 70% of a row's height, with a floor of 4 px. For example, a 20 px row gives 14
         ' px column text, a 17.5 px title and 7 px markers.
-        Dim myFont As Single = unitSize.Height * 0.7
-        If myFont < 4 Then
-            myFont = 4
-        Else
+        Dim fontSize As Single = unitSize.Height * 0.7
+        If fontSize < 4 Then
+            fontSize = 4
         End If
         Dim secFont As Font
         Dim PKFont As Font
-        Dim titleFont As Font = New Font("Arial", myFont * 1.25, FontStyle.Regular, GraphicsUnit.Pixel)
-        secFont = New Font("Arial", myFont, GraphicsUnit.Pixel)
+        Dim titleFont As Font = New Font("Arial", fontSize * 1.25, FontStyle.Regular, GraphicsUnit.Pixel)
+        secFont = New Font("Arial", fontSize, GraphicsUnit.Pixel)
         PKFont = New Font(secFont, FontStyle.Underline)
-        Dim minorFont As Font = New Font("Arial", myFont / 2, GraphicsUnit.Pixel)
+        Dim minorFont As Font = New Font("Arial", fontSize / 2, GraphicsUnit.Pixel)
 
-        Dim title As String
         Dim colName As String
         Dim w As Single
         Dim stringSize As Single
@@ -78,11 +76,10 @@ Public Class Table : Implements CanvasObject
 
         'finding the width of the table
         stringSize = g.MeasureString(Name, titleFont).Width / unitSize.Width + 0.5
-        For Each i As Column In columns 'box will ahve a minimum width of some
-            colName = i.Name
-            If i.type.Length > 0 Then
-                colName = colName & ": " & i.type
-            Else
+        For Each c As Column In columns 'box will have a minimum width of some
+            colName = c.Name
+            If c.type.Length > 0 Then
+                colName = colName & ": " & c.type
             End If
             ' Width in units is the text width plus the PK/FK cell plus a 0.4 margin.
             ' For example, 150 px of text on 20 px units gives 7.5 + 3.4 = 10.9, which rounds up
@@ -90,7 +87,6 @@ Public Class Table : Implements CanvasObject
             w = g.MeasureString(colName, secFont).Width / unitSize.Width + PROP_OFFSET + 0.4
             If w > stringSize Then
                 stringSize = w
-            Else
             End If
         Next
 
@@ -106,41 +102,39 @@ Public Class Table : Implements CanvasObject
         ' The divider sits PROP_OFFSET units from the left, as in the width calculation and the x
         ' offset of the column name text.
         g.DrawLine(Pens.Black, clip.X + (x + PROP_OFFSET) * unitSize.Width, clip.Y + (y + 1) * unitSize.Height, clip.X + (x + PROP_OFFSET) * unitSize.Width, clip.Y + (y + height) * unitSize.Height) 'line between PK values and names
-        Dim lx_int As Integer
-        lx_int = clip.X + x * unitSize.Width + (width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2 'adjusting the x so the title appears in a centered position
-        g.DrawString(Name, titleFont, Brushes.Black, lx_int, clip.Y + (y + 0.1) * unitSize.Height) 'title text
+        Dim titleX As Integer
+        titleX = clip.X + x * unitSize.Width + (width * unitSize.Width - g.MeasureString(Name, titleFont).Width) / 2 'adjusting the x so the title appears in a centered position
+        g.DrawString(Name, titleFont, Brushes.Black, titleX, clip.Y + (y + 0.1) * unitSize.Height) 'title text
 
-        Dim notNull As String
+        Dim keyLabel As String
         For Each myColumn In columns
             numOffset = numOffset + 1
             ' Position is the 1-based row in the sorted list. It is rewritten on every paint.
             myColumn.position = numOffset
-            notNull = ""
+            keyLabel = ""
             If myColumn.PK = True Then
-                notNull = "PK"
+                keyLabel = "PK"
             End If
             If myColumn.FK = True Then
-                notNull = "FK"
+                keyLabel = "FK"
             End If
             ' A column that is both a key and a reference shows both labels.
             If myColumn.PK And myColumn.FK Then
-                notNull = "PK, FK"
+                keyLabel = "PK, FK"
             End If
 
             colName = myColumn.Name
             If myColumn.type.Length > 0 Then
                 colName = colName & ": " & myColumn.type
             End If
-            title = colName
 
             Dim curFont As Font
             curFont = secFont
             If myColumn.PK Then
                 curFont = PKFont
-            Else
             End If
-            g.DrawString(title, curFont, Brushes.Black, clip.X + (x + PROP_OFFSET + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'name
-            g.DrawString(notNull, curFont, Brushes.Black, clip.X + (x + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'PK literal
+            g.DrawString(colName, curFont, Brushes.Black, clip.X + (x + PROP_OFFSET + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'name
+            g.DrawString(keyLabel, curFont, Brushes.Black, clip.X + (x + 0.1) * unitSize.Width, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'PK literal
             ' The N and U markers share one right-aligned slot. U is drawn half a row lower than
             ' N.
             RightSide = clip.X + (x + width - 0.1) * unitSize.Width - g.MeasureString("N", minorFont).Width
@@ -148,11 +142,9 @@ Public Class Table : Implements CanvasObject
             ' are.
             If myColumn.NotNull = True Or myColumn.PK = True Then
                 g.DrawString("N", minorFont, Brushes.Black, RightSide, clip.Y + (y + rowOffset + 0.1) * unitSize.Height) 'Not null informative markers
-            Else
             End If
             If myColumn.UniqueValues = True Or myColumn.PK = True Then
                 g.DrawString("U", minorFont, Brushes.Black, RightSide, clip.Y + (y + rowOffset + 0.5) * unitSize.Height) 'Unique informative markers
-            Else
             End If
             rowOffset = rowOffset + 1
         Next
@@ -167,11 +159,9 @@ Public Class Table : Implements CanvasObject
         ' canvas.
         If globalX < x * unitSize.Width Or globalX > (x + width) * unitSize.Width Then
             Return -1
-        Else
         End If
         If globalY < y * unitSize.Height Or globalY > (y + height) * unitSize.Height Then
             Return -1
-        Else
         End If
         globalY = globalY - (y * unitSize.Height)
         Dim result As Int16
@@ -182,11 +172,9 @@ Public Class Table : Implements CanvasObject
         ' 0.
         If result >= columns.Count Then
             result = columns.Count - 1
-        Else
         End If
         If result < 0 Then
             result = 0 'just in case
-        Else
         End If
         Return result
     End Function

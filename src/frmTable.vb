@@ -29,15 +29,15 @@ Public Class frmTable
         ' column is picked again.
         EnableColumnsControls(False)
     End Sub
-    Public Sub EnableColumnsControls(ByVal e As Boolean)
-        Me.cmdRemove.Enabled = e
-        Me.cmdJoin.Enabled = e
-        Me.txtCName.Enabled = e
-        Me.cmbType.Enabled = e
-        Me.chkPK.Enabled = e
-        Me.chkFK.Enabled = e
-        Me.chkNotNull.Enabled = e
-        Me.chkUnique.Enabled = e
+    Public Sub EnableColumnsControls(ByVal enabled As Boolean)
+        Me.cmdRemove.Enabled = enabled
+        Me.cmdJoin.Enabled = enabled
+        Me.txtCName.Enabled = enabled
+        Me.cmbType.Enabled = enabled
+        Me.chkPK.Enabled = enabled
+        Me.chkFK.Enabled = enabled
+        Me.chkNotNull.Enabled = enabled
+        Me.chkUnique.Enabled = enabled
     End Sub
     ''' <summary>
     ''' Runs on every close, so the typed table name is always kept. UpdateSize runs after the
