@@ -904,7 +904,7 @@ Public Class Form1
     End Sub
     ''' <summary>
     ''' Reloads only when a menu item has the name of the active set; otherwise dataTypes is left as
-    ''' it is.
+    ''' it is. Then only the item of the set in use stays checked.
     ''' </summary>
     Public Sub UpdateTypeSet()
         Dim m As MenuItem
@@ -914,6 +914,9 @@ Public Class Form1
                 ' -- reload set
                 ChangeTypeSet(activeTypeSet)
             End If
+        Next
+        For Each m In DataTypeSetMenu.MenuItems
+            m.Checked = (m.Text = activeTypeSet)
         Next
     End Sub
     ''' <summary>
@@ -1110,8 +1113,12 @@ MoveDone:
     End Sub
 
     Private Sub fmNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fmNew.Click
-        ' Cancel leaves the current document untouched.
-        If MayDiscardChanges() Then NewDocument()
+        ' Cancel leaves the current document untouched. The new drawing has no file yet, so the
+        ' next Save asks for a name.
+        If MayDiscardChanges() Then
+            NewDocument()
+            curFilePath = ""
+        End If
     End Sub
 
     Public Function ShowSavePrompt() As MsgBoxResult

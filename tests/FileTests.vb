@@ -20,6 +20,11 @@ Public Class FileTests
                 File.WriteAllText(drawing, "<Schema width=""20"" height=""15"" typeSet=""Tiny"" />")
                 f.Open(drawing)
                 Assert.Equal({"Money", "Text"}, f.TypeSet)
+                Assert.True(item.Checked)
+                Assert.False(f.DataTypeSetMenu.MenuItems(0).Checked)
+                f.fmNew.PerformClick()
+                Assert.True(f.DataTypeSetMenu.MenuItems(0).Checked)
+                Assert.False(item.Checked)
             End Using
         Finally
             File.Delete(dts)
@@ -71,11 +76,19 @@ Public Class FileTests
 
     <Fact>
     Public Sub NewEmptiesTheDrawingAndResetsTheCanvas()
-        Dim f As Form1 = OpenDrawing(TablesXml)
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllText(path, "<Schema width=""24"" height=""18"">" & TablesXml & "</Schema>")
+        Dim f As Form1 = Opened(path)
         f.fmNew.PerformClick()
         Assert.Empty(f.objects)
         Assert.Equal(15, f.modelHeight)
         Assert.Equal(4 / 3, f.modelRatio, 4)
+        ' The new drawing has no file: Save asks for a name and leaves the opened file alone.
+        Dim original As String = File.ReadAllText(path)
+        Answer(Of Form)(Pressed("Cancel"))
+        f.fmSave.PerformClick()
+        AssertAnswered()
+        Assert.Equal(original, File.ReadAllText(path))
     End Sub
 
     ''' <summary>
